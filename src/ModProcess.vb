@@ -1,0 +1,27 @@
+Module ModProcess
+
+    ''' <summary>
+    ''' Opens the file with its associated program. A missing path returns silently, and ErrorDialog
+    ''' reports when no program is associated.
+    ''' </summary>
+    Public Sub StartProcess(ByVal Path As String, Optional WindowMaximized As Boolean = False)
+        If Not IO.File.Exists(Path) Then Exit Sub
+        Dim l_myProc As New Process
+        With l_myProc
+            ' Exited only fires with this set, and its handler disposes the Process.
+            .EnableRaisingEvents = True
+            AddHandler l_myProc.Exited, AddressOf OnProcessExit
+            .StartInfo.FileName = Path
+            .StartInfo.ErrorDialog = True
+            If WindowMaximized Then .StartInfo.WindowStyle = ProcessWindowStyle.Maximized
+            .Start()
+        End With
+    End Sub
+
+    Private Sub OnProcessExit(sender As Object, e As EventArgs)
+        Dim p As Process = DirectCast(sender, Process)
+        p.Dispose()
+        p = Nothing
+    End Sub
+
+End Module
