@@ -4,12 +4,6 @@ Partial Public Class Form1
 
 #Region "Declarations"
 
-  Public Enum MODETYPE As Integer
-    THUMB = 0
-    DETAIL = 1
-    NONE = 2
-  End Enum
-
 #Region "Events"
 
   Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click

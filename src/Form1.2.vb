@@ -137,7 +137,8 @@ Partial Public Class Form1
         Cursor = Cursors.Default
         FormIsLoaded = True
         KeyPreview = True
-        Show()
+        ' The form is already being shown here: a second Show() from within Load waits forever for
+        ' a map event under Mono's X11 driver, so it is left out.
 
         ' Must run before the FirstRun test below, which nothing else in this file sets.
         ReadRegValues()

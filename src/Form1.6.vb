@@ -8,7 +8,7 @@ Partial Public Class Form1
     Private Sub LoadBooksTHUMB(ByVal CollectionID As Integer, Optional ByVal Query As String = "")
         Me.Cursor = Cursors.WaitCursor
         Dim sSQL As String = ""
-        Dim TMPD As System.Data.OleDb.OleDbDataAdapter
+        Dim TMPD As OleDbDataAdapter
         Dim TMPT As DataTable
         Dim vSort As String
         ' SORT is the same flag that column clicks toggle, so the title order follows the last

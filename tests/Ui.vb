@@ -1,0 +1,84 @@
+Imports System.IO
+Imports System.Threading
+
+''' <summary>
+''' The program runs on the main thread, as its Sub Main starts it, and every test runs its steps
+''' there through Ui.Run. Message and input boxes that a step opens are answered from Ui.Answers
+''' (a button caption, or the text to type); what they said is kept in Ui.Seen.
+''' </summary>
+Friend Module Ui
+
+    Friend ReadOnly Answers As New Queue(Of String)
+    Friend ReadOnly Seen As New List(Of String)
+    Private MainWindow As Form1
+    Private WithEvents Ticker As System.Windows.Forms.Timer
+    Private ReadOnly Ready As New ManualResetEvent(False)
+
+    ''' <summary>
+    ''' Runs the program as its Sub Main does: My.Application with the default Form1 as the main
+    ''' form, on a new library and past the first start's questions.
+    ''' </summary>
+    Friend Sub Launch()
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", "200")
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "NO")
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", "NO")
+        ModDB.DBFile = NewLibrary()
+        ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
+        AddHandler Application.Idle, AddressOf FirstIdle
+        Global.eLIB.My.MyProject.Application.Run(New String() {})
+    End Sub
+
+    Private Sub FirstIdle(ByVal sender As Object, ByVal e As EventArgs)
+        MainWindow = Application.OpenForms.OfType(Of Form1)().FirstOrDefault()
+        If MainWindow Is Nothing OrElse Not MainWindow.Visible Then Exit Sub
+        RemoveHandler Application.Idle, AddressOf FirstIdle
+        Ticker = New System.Windows.Forms.Timer() With {.Interval = 50, .Enabled = True}
+        Ready.Set()
+    End Sub
+
+    ''' <summary>Runs the step on the program's thread; its exception comes back here.</summary>
+    Friend Sub Run(ByVal stepToRun As Action)
+        Ready.WaitOne()
+        Dim failure As Exception = Nothing
+        MainWindow.Invoke(New MethodInvoker(Sub()
+                                                Try
+                                                    stepToRun()
+                                                Catch ex As Exception
+                                                    failure = ex
+                                                End Try
+                                            End Sub))
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
+            If Not isMessage AndAlso Not (f.GetType() Is GetType(Form) AndAlso box IsNot Nothing) Then Continue For
+            Dim said As String = If(isMessage, CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)), f.Controls.OfType(Of Label)().First().Text)
+            Seen.Add(f.Text & ": " & said)
+            Dim answer As String = If(Answers.Count > 0, Answers.Dequeue(), Nothing)
+            If Not isMessage Then
+                If answer IsNot Nothing Then box.Text = answer
+                answer = If(answer Is Nothing, "Cancel", "OK")
+            End If
+            Dim buttons As List(Of Button) = f.Controls.OfType(Of Button)().ToList()
+            Dim target As Button = buttons.FirstOrDefault(Function(b) b.Text.Replace("&", "") = If(answer, "OK"))
+            If target Is Nothing Then target = buttons.Last()
+            target.PerformClick()
+        Next
+    End Sub
+
+    ''' <summary>The main window: the default instance that the program made.</summary>
+    Friend Function MainForm() As Form1
+        Return Global.eLIB.My.MyProject.Forms.Form1
+    End Function
+
+    ''' <summary>A new library file made from the program's empty library.</summary>
+    Friend Function NewLibrary() As String
+        Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".dat")
+        IO.File.WriteAllBytes(file, Global.eLIB.My.Resources.DB_Empty)
+        Return file
+    End Function
+
+End Module
