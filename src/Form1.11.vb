@@ -95,7 +95,7 @@ Partial Public Class Form1
       ' Pages are cached under UsrTmpDir\BookID and taken from the archive named in the second
       ' tab's tooltip only when not yet on disk.
       If Not File.Exists(Page) Then Page = ExtractFileFromCBArchive(TabControl1.TabPages(1).ToolTipText, BookID, cbFiles(PEXID))
-      CBZBox.ImageLocation = Page
+      CBZBox.ImageLocation = IO.Path.GetFullPath(Page)
       CBZBox.Load()
       CBZBox.Tag = PEXID
       ' Index to label is plus one, e.g. index 4 of a 12-file archive (upper bound 11) shows "Page
@@ -114,7 +114,7 @@ Partial Public Class Form1
       'Page filename
       Dim Page As String = UsrTmpDir & "\" & BookID & "\" & cbFiles(PEXID).ToString
       If Not File.Exists(Page) Then Page = ExtractFileFromCBArchive(TabControl1.TabPages(1).ToolTipText, BookID, cbFiles(PEXID))
-      CBZBox.ImageLocation = Page
+      CBZBox.ImageLocation = IO.Path.GetFullPath(Page)
       CBZBox.Load()
       ' The label is written before Tag changes, so the old index, which is one more than the new
       ' one, is the new one-based number: stepping from index 3 to 2 shows "Page 3". Swapping
@@ -131,7 +131,7 @@ Partial Public Class Form1
     'Page filename
     Dim Page As String = UsrTmpDir & "\" & BookID & "\" & cbFiles(0).ToString
     If Not File.Exists(Page) Then Page = ExtractFileFromCBArchive(TabControl1.TabPages(1).ToolTipText, BookID, cbFiles(0))
-    CBZBox.ImageLocation = Page
+    CBZBox.ImageLocation = IO.Path.GetFullPath(Page)
     CBZBox.Load()
     ToolStripLabel3.Text = "Page 1/" & (cbFiles.GetUpperBound(0) + 1).ToString
     CBZBox.Tag = 0
@@ -144,7 +144,7 @@ Partial Public Class Form1
     'Page filename
     Dim Page As String = UsrTmpDir & "\" & BookID & "\" & cbFiles(cbFiles.GetUpperBound(0)).ToString
     If Not File.Exists(Page) Then Page = ExtractFileFromCBArchive(TabControl1.TabPages(1).ToolTipText, BookID, cbFiles(cbFiles.GetUpperBound(0)))
-    CBZBox.ImageLocation = Page
+    CBZBox.ImageLocation = IO.Path.GetFullPath(Page)
     CBZBox.Load()
     ' Tag and label both use the upper bound: 12 files give index 11 and "Page 12/12".
     CBZBox.Tag = cbFiles.GetUpperBound(0)
@@ -161,7 +161,7 @@ Partial Public Class Form1
         'Page filename
         Dim Page As String = UsrTmpDir & "\" & BookID & "\" & cbFiles(PEXID).ToString
         If Not File.Exists(Page) Then Page = ExtractFileFromCBArchive(TabControl1.TabPages(1).ToolTipText, BookID, cbFiles(PEXID))
-        CBZBox.ImageLocation = Page
+        CBZBox.ImageLocation = IO.Path.GetFullPath(Page)
         CBZBox.Load()
         CBZBox.Tag = PEXID
         ToolStripLabel3.Text = "Page " & (PEXID + 1).ToString(Globalization.CultureInfo.CurrentCulture) & "/" & (cbFiles.GetUpperBound(0) + 1).ToString()

@@ -205,7 +205,7 @@ Partial Public Class Form1
                         ' UsrTmpDir\<BookId>\, so each book gets its own folder. An archive with
                         ' no entries ends in the silent Catch below.
                         ExtractFileFromCBArchive(vfilepath, bkID, cbFiles(0))
-                        CBZBox.ImageLocation = UsrTmpDir & "\" & bkID & "\" & cbFiles(0).ToString
+                        CBZBox.ImageLocation = IO.Path.GetFullPath(UsrTmpDir & "\" & bkID & "\" & cbFiles(0).ToString)
                         CBZBox.Load()
                         Me.TabControl1.TabPages(1).ToolTipText = vfilepath
                         ' The page count is the upper bound plus one. For example, 24 entries give

@@ -271,13 +271,16 @@ Partial Public Class Form1
                             ' delete, so it leaves the library even if the file cannot be deleted.
                             ModDB.DB_Book_SetActive(BKID, False)
                             Try
-                                ' The browser leaves the file before it is deleted from disk.
-                                If Me.WebBrowser1.Url.LocalPath = FNAME Then
-                                    WebBrowser1.Navigate(System.IO.Path.GetDirectoryName(FNAME))
-                                    Do Until Me.WebBrowser1.Url.LocalPath = System.IO.Path.GetDirectoryName(FNAME)
-                                        System.Windows.Forms.Application.DoEvents()
-                                    Loop
-                                End If
+                                Try
+                                    ' The browser leaves the file before it is deleted from disk.
+                                    If Me.WebBrowser1.Url.LocalPath = FNAME Then
+                                        WebBrowser1.Navigate(System.IO.Path.GetDirectoryName(FNAME))
+                                        Do Until Me.WebBrowser1.Url.LocalPath = System.IO.Path.GetDirectoryName(FNAME)
+                                            System.Windows.Forms.Application.DoEvents()
+                                        Loop
+                                    End If
+                                Catch ex As Exception
+                                End Try
                                 If System.IO.File.Exists(FNAME) Then FileSystem.Kill(FNAME)
                             Catch ex As Exception
                             Finally

@@ -38,7 +38,7 @@ Module ModCBZCBR
     Try
       ' An empty path or an unreadable file lands in the Catch, and the function returns Nothing.
       ' FromFile keeps the file locked while the image lives.
-      LargePic = Bitmap.FromFile(BtpDir, True)
+      LargePic = Bitmap.FromFile(IO.Path.GetFullPath(BtpDir), True)
       ' Only larger images are resized, and always to exactly 150 x 200, so 1000 x 1500 becomes
       ' 150 x 200 and the aspect ratio is lost.
       If LargePic.Width > 150 Or LargePic.Height > 200 Then
