@@ -426,9 +426,11 @@ Partial Public Class Form1
         Else
             ' Copies the row's colours and font so the alternating colours from SetItemsColors
             ' reach every subitem.
-            e.SubItem.BackColor = e.Item.BackColor
-            e.SubItem.ForeColor = e.Item.ForeColor
-            e.SubItem.Font = e.Item.Font
+            ' Each assignment repaints the item under Mono, so a value already in place is left
+            ' alone; otherwise painting never ends.
+            If e.SubItem.BackColor <> e.Item.BackColor Then e.SubItem.BackColor = e.Item.BackColor
+            If e.SubItem.ForeColor <> e.Item.ForeColor Then e.SubItem.ForeColor = e.Item.ForeColor
+            If Not e.SubItem.Font.Equals(e.Item.Font) Then e.SubItem.Font = e.Item.Font
             e.DrawDefault = True
         End If
     End Sub

@@ -12,6 +12,8 @@ Module ModProcess
             .EnableRaisingEvents = True
             AddHandler l_myProc.Exited, AddressOf OnProcessExit
             .StartInfo.FileName = Path
+            ' Mono does not hand a document to the desktop's opener itself, so xdg-open is asked.
+            If Environment.OSVersion.Platform = PlatformID.Unix Then .StartInfo.FileName = "xdg-open" : .StartInfo.Arguments = """" & Path & """"
             .StartInfo.ErrorDialog = True
             If WindowMaximized Then .StartInfo.WindowStyle = ProcessWindowStyle.Maximized
             .Start()

@@ -8,14 +8,23 @@ Imports System.IO
 ''' </summary>
 Module Program
 
+    ''' <summary>What the desktop was asked to open (by xdg-open), a line each.</summary>
+    Friend Opened As String
+
     Function Main(ByVal args As String()) As Integer
         ' The settings (registry), the application data and the temporary files of the tests go to
-        ' a home of their own.
+        ' a home of their own; the desktop's opener is one that only notes what it is given, and
+        ' stubs/ gives explorer, as the README's start command does.
         Dim home As String = Path.Combine(Path.GetTempPath(), "elib-tests-" & Guid.NewGuid().ToString("N"))
-        Directory.CreateDirectory(home)
+        Dim bin As String = Path.Combine(home, "bin")
+        Directory.CreateDirectory(bin)
+        Opened = Path.Combine(home, "opened.log")
+        File.WriteAllText(Path.Combine(bin, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & Opened & "'" & vbLf)
+        Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
+        Dim here As String = AppDomain.CurrentDomain.BaseDirectory
         Environment.SetEnvironmentVariable("HOME", home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(home, ".config"))
-        Dim here As String = AppDomain.CurrentDomain.BaseDirectory
+        Environment.SetEnvironmentVariable("PATH", bin & ":" & Path.GetFullPath(Path.Combine(here, "..", "..", "..", "..", "stubs")) & ":" & Environment.GetEnvironmentVariable("PATH"))
         Dim runnerArgs As New List(Of String) From {Path.Combine(here, "eLIB.Tests.exe"), "-noappdomain", "-parallel", "none"}
         runnerArgs.AddRange(args)
         Dim result As Integer = 1

@@ -1,0 +1,172 @@
+''' <summary>Collections in the tree and books in collections.</summary>
+Public Class CollectionTests
+
+    ''' <summary>A right click on the node, then the menu entry, as the user does.</summary>
+    Private Shared Sub MenuOn(ByVal f As Form1, ByVal node As TreeNode, ByVal entry As ToolStripMenuItem)
+        Books.Raise(f.TreeView1, "OnNodeMouseClick", New TreeNodeMouseClickEventArgs(node, MouseButtons.Right, 1, 0, 0))
+        entry.PerformClick()
+        f.ContextMenuCollections.Close()
+        f.ContextMenuSortColl.Close()
+    End Sub
+
+    ''' <summary>Ends the label edit that a new collection starts, with the name typed.</summary>
+    Private Shared Sub Rename(ByVal tree As TreeView, ByVal node As TreeNode, ByVal name As String)
+        node.EndEdit(True)
+        tree.SelectedNode = node
+        Books.Raise(tree, "OnAfterLabelEdit", New NodeLabelEditEventArgs(node, name))
+        node.Text = name
+    End Sub
+
+    ''' <summary>
+    ''' The selected books dropped on a collection: what ListView1_ItemDrag sets up, the target
+    ''' that TreeView1_DragOver selects, and the drop with the effect the drag ended with.
+    ''' </summary>
+    Private Shared Sub DragBooks(ByVal f As Form1, ByVal source As TreeNode, ByVal target As TreeNode, ByVal effect As DragDropEffects)
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Form1).GetField("DRAGGING", flags).SetValue(f, True)
+        GetType(Form1).GetField("NodeBeforeDrag", flags).SetValue(f, source)
+        f.TreeView1.SelectedNode = target
+        Books.Raise(f.TreeView1, "OnDragDrop", New DragEventArgs(New DataObject(f.ListView1.SelectedItems(0)), 0, 0, 0, DragDropEffects.Copy Or DragDropEffects.Move, effect))
+        f.TreeView1.SelectedNode = source
+        GetType(Form1).GetField("DRAGGING", flags).SetValue(f, False)
+    End Sub
+
+    Private Shared Function Child(ByVal parent As TreeNode, ByVal name As String) As TreeNode
+        Return parent.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
+    End Function
+
+    <Fact>
+    Public Sub CollectionsAreAddedNestedRenamedSortedMovedAndRemoved()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim root As TreeNode = f.TreeView1.Nodes("root")
+                   MenuOn(f, root, f.ToolStripMenuItem1)
+                   Rename(f.TreeView1, f.TreeView1.SelectedNode, "Science")
+                   MenuOn(f, root, f.ToolStripMenuItem1)
+                   Rename(f.TreeView1, f.TreeView1.SelectedNode, "Art")
+                   Dim science As Integer = ModDB.GetCollectionIDbyName("Science")
+                   Dim art As Integer = ModDB.GetCollectionIDbyName("Art")
+                   Assert.True(science > 0 AndAlso art > 0)
+                   MenuOn(f, Books.Node(f, science), f.AddSubCollectionToolStripMenuItem)
+                   Rename(f.TreeView1, f.TreeView1.SelectedNode, "Physics")
+                   Dim physics As Integer = ModDB.GetCollectionIDbyName("Physics")
+                   Assert.True(ModDB.DB_CollectionIsParent(science))
+
+                   ' The tree read back from the library has the same nesting.
+                   f.FillTreeviewWithCollections()
+                   root = f.TreeView1.Nodes("root")
+                   Assert.Equal("Physics", Child(Child(root, "Science"), "Physics").Text)
+
+                   f.Sort_AlphabeticallyInversed.PerformClick()
+                   Assert.Equal({"Science", "Art"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                   f.Sort_Alphabetically.PerformClick()
+                   Assert.Equal({"Art", "Science"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                   f.Sort_Newly_Created.PerformClick()
+                   Assert.Equal({"Art", "Science"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+                   f.Sort_by_First_Created.PerformClick()
+                   Assert.Equal({"Science", "Art"}, root.Nodes.Cast(Of TreeNode)().Select(Function(n) n.Text))
+
+                   ' Dragging Art onto Physics nests it there.
+                   f.TreeView1.SelectedNode = Books.Node(f, physics)
+                   Books.Raise(f.TreeView1, "OnDragDrop", New DragEventArgs(New DataObject(Books.Node(f, art)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                   f.FillTreeviewWithCollections()
+                   Assert.Equal("Art", Child(Child(Child(f.TreeView1.Nodes("root"), "Science"), "Physics"), "Art").Text)
+
+                   ' Removing Science takes it from the library; Physics comes to the top.
+                   MenuOn(f, Books.Node(f, science), f.RemoveCollection)
+                   Assert.Equal(0, ModDB.GetCollectionIDbyName("Science"))
+                   Assert.Equal("Physics", Child(f.TreeView1.Nodes("root"), "Physics").Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BooksAreAddedMovedDraggedAndRemovedFromCollections()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim folder As String = Books.NewFolder()
+                   Dim a As Integer = Books.Add(folder, "a.pdf")
+                   Dim b As Integer = Books.Add(folder, "b.pdf")
+                   Books.Show(f, f.TreeView1.Nodes("newbooks"))
+                   Books.SelectBooks(f, a, b)
+
+                   ' Add to Collection, making the collection and a subcollection in the dialog.
+                   f.AddToCollectionToolStripMenuItem1.PerformClick()
+                   Dim dialog As FrmMoveToColl = Application.OpenForms.OfType(Of FrmMoveToColl)().Last()
+                   Assert.False(f.Enabled)
+                   dialog.ToolStripButton1.PerformClick()
+                   Rename(dialog.TreeView1, dialog.TreeView1.SelectedNode, "Shelf")
+                   dialog.ToolStripButton2.PerformClick()
+                   Rename(dialog.TreeView1, dialog.TreeView1.SelectedNode, "Top shelf")
+                   Dim shelf As Integer = ModDB.GetCollectionIDbyName("Shelf")
+                   Dim top As Integer = ModDB.GetCollectionIDbyName("Top shelf")
+                   Assert.Equal("Top shelf", Books.Node(f, top).Text)
+                   dialog.TreeView1.SelectedNode = dialog.TreeView1.Nodes.Find(shelf.ToString(), True).First()
+                   dialog.OK_Button.PerformClick()
+                   Assert.True(f.Enabled)
+                   Assert.Empty(f.ListView1.Items)
+                   Assert.Equal({a, b}, Books.Show(f, Books.Node(f, shelf)).OrderBy(Function(x) x))
+
+                   ' Move to Collection takes the book out of the one shown.
+                   Books.SelectBooks(f, a)
+                   f.MoveToCollectionToolStripMenuItem.PerformClick()
+                   dialog = Application.OpenForms.OfType(Of FrmMoveToColl)().Last()
+                   dialog.TreeView1.SelectedNode = dialog.TreeView1.Nodes.Find(top.ToString(), True).First()
+                   dialog.OK_Button.PerformClick()
+                   Assert.Equal({b}, Books.Show(f, Books.Node(f, shelf)))
+                   Assert.Equal({a}, Books.Show(f, Books.Node(f, top)))
+
+                   ' Dragging books: a copy with Ctrl, a move without.
+                   Books.Show(f, Books.Node(f, top))
+                   Books.SelectBooks(f, a)
+                   DragBooks(f, Books.Node(f, top), Books.Node(f, shelf), DragDropEffects.Copy)
+                   Assert.True(ModDB.IsAlreadyInCollection(a, shelf))
+                   Assert.True(ModDB.IsAlreadyInCollection(a, top))
+                   Books.Show(f, Books.Node(f, shelf))
+                   Books.SelectBooks(f, b)
+                   DragBooks(f, Books.Node(f, shelf), Books.Node(f, top), DragDropEffects.Move)
+                   Assert.False(ModDB.IsAlreadyInCollection(b, shelf))
+                   Assert.True(ModDB.IsAlreadyInCollection(b, top))
+
+                   ' Remove from Collection.
+                   Books.Show(f, Books.Node(f, top))
+                   Books.SelectBooks(f, a, b)
+                   f.RemoveFromCollectionToolStripMenuItem.PerformClick()
+                   Assert.Empty(Books.Show(f, Books.Node(f, top)))
+                   Assert.Equal({b}, Books.Show(f, f.TreeView1.Nodes("newbooks")))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RemovedAndLostBooksLeaveTheLists()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim folder As String = Books.NewFolder()
+                   Dim a As Integer = Books.Add(folder, "a.pdf")
+                   Dim b As Integer = Books.Add(folder, "b.pdf")
+                   Dim c As Integer = Books.Add(folder, "c.pdf")
+                   Books.Show(f, f.TreeView1.Nodes("newbooks"))
+                   Books.SelectBooks(f, a)
+                   Ui.Answers.Enqueue("Yes")
+                   f.RemoveFromLibraryToolStripMenuItem1.PerformClick()
+                   Assert.False(ModDB.DB_Book_IsActive(a))
+                   Assert.True(IO.File.Exists(IO.Path.Combine(folder, "a.pdf")))
+                   Assert.Equal({b, c}, Books.Show(f, f.TreeView1.Nodes("newbooks")).OrderBy(Function(x) x))
+
+                   ' Files no longer on disk: No marks them, Yes takes them out.
+                   IO.File.Delete(IO.Path.Combine(folder, "b.pdf"))
+                   Ui.Seen.Clear()
+                   Ui.Answers.Enqueue("No")
+                   f.ToolStripButton9.PerformClick()
+                   Assert.Contains("There are 1 files not found", String.Join("|", Ui.Seen))
+                   Assert.Equal(Color.Orange, f.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) CInt(i.Tag) = b).BackColor)
+                   Ui.Answers.Enqueue("Yes")
+                   f.ToolStripButton9.PerformClick()
+                   Assert.False(ModDB.DB_Book_IsActive(b))
+                   Assert.Equal({c}, Books.Show(f, f.TreeView1.Nodes("newbooks")))
+               End Sub)
+    End Sub
+
+End Class
