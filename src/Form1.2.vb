@@ -191,6 +191,9 @@ Partial Public Class Form1
             .Anchor = 1 & 4 ' This makes header control resize along with form
             .Dock = DockStyle.Fill
             .SizeMode = PictureBoxSizeMode.Zoom
+            ' Mono starts loading a new ImageLocation on its own unless told to wait for it, and a
+            ' page turned before that load ends throws.
+            .WaitOnLoad = True
             .SendToBack()
             .Visible = False
         End With

@@ -212,7 +212,7 @@ Module ModNetISBN
             My.Application.DoEvents()
 
             ' Any failure, including an undecodable file, returns Nothing.
-            eFp = Image.FromFile(sFile)
+            eFp = Image.FromFile(IO.Path.GetFullPath(sFile))
         Catch ex As Exception
             eFp = Nothing
         End Try

@@ -74,8 +74,12 @@ Friend Module Ui
         Return Global.eLIB.My.MyProject.Forms.Form1
     End Function
 
-    ''' <summary>A new library file made from the program's empty library.</summary>
+    ''' <summary>
+    ''' A new library file made from the program's empty library. The comic pages and downloads of the
+    ''' last library go, as they do when the program closes: book ids start again.
+    ''' </summary>
     Friend Function NewLibrary() As String
+        If Directory.Exists(ModCBZCBR.UsrTmpDir) Then Directory.Delete(ModCBZCBR.UsrTmpDir, True)
         Dim file As String = Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString("N") & ".dat")
         IO.File.WriteAllBytes(file, Global.eLIB.My.Resources.DB_Empty)
         Return file
