@@ -25,7 +25,8 @@ Module Program
         Environment.SetEnvironmentVariable("HOME", home)
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(home, ".config"))
         Environment.SetEnvironmentVariable("PATH", bin & ":" & Path.GetFullPath(Path.Combine(here, "..", "..", "..", "..", "stubs")) & ":" & Environment.GetEnvironmentVariable("PATH"))
-        Dim runnerArgs As New List(Of String) From {Path.Combine(here, "eLIB.Tests.exe"), "-noappdomain", "-parallel", "none"}
+        Dim results As String = Path.Combine(home, "results.xml")
+        Dim runnerArgs As New List(Of String) From {Path.Combine(here, "eLIB.Tests.exe"), "-noappdomain", "-parallel", "none", "-xml", results}
         runnerArgs.AddRange(args)
         Dim result As Integer = 1
         Dim runner As New Threading.Thread(Sub()
@@ -35,6 +36,10 @@ Module Program
         runner.Start()
         Ui.Launch()
         runner.Join()
+        If File.Exists(results) Then
+            Dim run As XElement = XDocument.Load(results).Root.Element("assembly")
+            Console.WriteLine(run.Attribute("passed").Value & " passed, " & run.Attribute("failed").Value & " failed")
+        End If
         Return result
     End Function
 
