@@ -42,6 +42,17 @@ Friend Module Books
         target.GetType().GetMethod(raiser, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {e.GetType()}, Nothing).Invoke(target, {e})
     End Sub
 
+    ''' <summary>How often the desktop was asked to open this path; waits a while for the count.</summary>
+    Friend Function TimesOpened(ByVal what As String, ByVal expected As Integer) As Integer
+        Dim count As Integer = 0
+        For i As Integer = 1 To 50
+            If File.Exists(Program.Opened) Then count = File.ReadAllLines(Program.Opened).Count(Function(l) l = what)
+            If count >= expected Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return count
+    End Function
+
     Friend Function Row(ByVal id As Integer) As DataRow
         Return ModDB.GetBookRowbyID(id)
     End Function

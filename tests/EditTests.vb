@@ -106,13 +106,7 @@ Public Class EditTests
                    f.vUseInternalViewer = True
                    Assert.Equal(2, CInt(Books.Row(a)("ReadCount")))
                    Assert.Equal("READ = 2 Times", f.Label5.Text)
-                   Dim opened As String() = {}
-                   For i As Integer = 1 To 50
-                       If File.Exists(Program.Opened) Then opened = File.ReadAllLines(Program.Opened)
-                       If opened.Count(Function(l) l = Path.Combine(folder, "read me.pdf")) >= 2 Then Exit For
-                       Threading.Thread.Sleep(100)
-                   Next
-                   Assert.Equal(2, opened.Count(Function(l) l = Path.Combine(folder, "read me.pdf")))
+                   Assert.Equal(2, Books.TimesOpened(Path.Combine(folder, "read me.pdf"), 2))
                End Sub)
     End Sub
 

@@ -36,4 +36,37 @@ Public Class StartTests
                End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ViewMenuAndToolbarsChangeSizeViewAndPane()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   f.SmallToolStripMenuItem.PerformClick()
+                   Assert.Equal(New Size(CInt(f.sW), CInt(f.sH)), f.ImageList2.ImageSize)
+                   For Each expected As ToolStripMenuItem In {f.MediumToolStripMenuItem, f.BigToolStripMenuItem, f.HugeToolStripMenuItem, f.SmallToolStripMenuItem}
+                       f.ToolStripButton2.PerformClick()
+                       Assert.True(expected.Checked)
+                   Next
+                   Assert.Equal("[Small]", f.ToolStripButton2.Text)
+                   f.ToolStripButton1.PerformClick()
+                   Assert.False(f.SplitContainer1.Panel1.Visible)
+                   f.ToolStripButton1.PerformClick()
+                   Assert.True(f.SplitContainer1.Panel1.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AboutShowsTheVersionAndGivesBackTheWindow()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.AboutToolStripMenuItem.PerformClick()
+                   Dim about As AboutBox1 = Application.OpenForms.OfType(Of AboutBox1)().Single()
+                   Assert.False(f.Enabled)
+                   Assert.StartsWith("Version ", about.LabelVersion.Text)
+                   Assert.Contains("v1.3.2", about.TextBoxDescription.Text)
+                   about.OKButton.PerformClick()
+                   Assert.True(f.Enabled)
+               End Sub)
+    End Sub
+
 End Class

@@ -74,13 +74,7 @@ Public Class StoreTests
                    Ui.Seen.Clear()
                    f.OpenContainingFolderToolStripMenuItem.PerformClick()
                    Assert.Contains("a.pdf not found !", Ui.Seen.Single())
-                   Dim opened As String() = {}
-                   For i As Integer = 1 To 50
-                       If File.Exists(Program.Opened) Then opened = File.ReadAllLines(Program.Opened)
-                       If opened.Count(Function(l) l = folder) >= 2 Then Exit For
-                       Threading.Thread.Sleep(100)
-                   Next
-                   Assert.Equal(2, opened.Count(Function(l) l = folder))
+                   Assert.Equal(2, Books.TimesOpened(folder, 2))
                End Sub)
     End Sub
 
