@@ -84,7 +84,9 @@ Partial Public Class Form1
         ' again.
         If ReadSplashValue() Then
             Dim mySplash As New SplashScreen1
-            Me.Enabled = False
+            ' Disabled once shown: under Mono a form that is still disabled when its Load ends takes
+            ' no mouse click after it is enabled again.
+            AddHandler Shown, Sub() Enabled = False
             mySplash.Show(Me)
         End If
         ReadThumbValues()
@@ -158,7 +160,8 @@ Partial Public Class Form1
             If MsgBox("This seems to be your first execution, do you want to perform a scan?", MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton1, "First time") = MsgBoxResult.Yes Then
 
                 Dim FormNewLibrary As New FrmUpdateLibrary
-                Me.Enabled = False
+                ' Disabled once shown, as above.
+                AddHandler Shown, Sub() Enabled = False
                 FormNewLibrary.Show(Me)
             End If
         Else

@@ -36,5 +36,8 @@ Partial Public NotInheritable Class SplashScreen1
     Timer1.Stop()
     Timer1.Enabled = False
     Me.Close()
+    ' Under Mono an open message box (the first start's questions in Form1_Load) keeps the splash
+    ' from closing: it is hidden, and closes as Form1 is shown, before the first start's scan.
+    If Visible Then Hide() : AddHandler Form1.Shown, Sub() Close()
   End Sub
 End Class

@@ -23,8 +23,12 @@ Module Program
         Process.Start("chmod", "+x """ & Path.Combine(bin, "xdg-open") & """").WaitForExit()
         Dim here As String = AppDomain.CurrentDomain.BaseDirectory
         Environment.SetEnvironmentVariable("HOME", home)
+        ' Mono took the registry's folder from HOME as the process started.
+        GetType(Microsoft.Win32.RegistryKey).Assembly.GetType("Microsoft.Win32.KeyHandler").GetField("user_store", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, Path.Combine(home, ".mono", "registry"))
         Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Path.Combine(home, ".config"))
         Environment.SetEnvironmentVariable("PATH", bin & ":" & Path.GetFullPath(Path.Combine(here, "..", "..", "..", "..", "stubs")) & ":" & Environment.GetEnvironmentVariable("PATH"))
+        ' "later-start": the program alone, started on the settings that an earlier start left.
+        If args.SequenceEqual({"later-start"}) Then Return Ui.LaterStart()
         Dim results As String = Path.Combine(home, "results.xml")
         Dim runnerArgs As New List(Of String) From {Path.Combine(here, "eLIB.Tests.exe"), "-noappdomain", "-parallel", "none", "-xml", results}
         runnerArgs.AddRange(args)

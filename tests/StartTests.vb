@@ -1,4 +1,31 @@
+Imports System.IO
+
 Public Class StartTests
+
+    <Fact>
+    Public Sub StartWithTheSplashEndsWithTheSplashClosedAndTheWindowTakingClicks()
+        ' The tests' start is a first start with the splash on: the first start's questions were
+        ' still open when the splash's time ran out.
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   Assert.Contains(Ui.StartSeen, Function(s) s.Contains("Check for new versions at startup ?"))
+                   Assert.Contains(Ui.StartSeen, Function(s) s.Contains("do you want to perform a scan?"))
+                   Assert.Empty(Application.OpenForms.OfType(Of SplashScreen1)())
+                   Assert.True(f.Enabled)
+                   Assert.True(Ui.TakesClicks(f.TreeView1))
+                   Assert.True(Ui.TakesClicks(f.MenuStrip1))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LaterStartWithTheSplashEndsWithTheWindowTakingClicks()
+        ' The program started again in a process of its own.
+        Dim tests As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "eLIB.Tests.exe")
+        Using start As Process = Process.Start(New ProcessStartInfo("mono", """" & tests & """ later-start") With {.UseShellExecute = False})
+            Assert.True(start.WaitForExit(60000))
+            Assert.Equal(0, start.ExitCode)
+        End Using
+    End Sub
 
     <Fact>
     Public Sub NewLibraryShowsTheFixedTree()

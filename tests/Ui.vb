@@ -10,29 +10,56 @@ Friend Module Ui
 
     Friend ReadOnly Answers As New Queue(Of String)
     Friend ReadOnly Seen As New List(Of String)
+    ''' <summary>What the boxes of the start said.</summary>
+    Friend StartSeen As String()
     Private MainWindow As Form1
     Private WithEvents Ticker As System.Windows.Forms.Timer
     Private ReadOnly Ready As New ManualResetEvent(False)
+    ''' <summary>Until then, a box waits while the splash is on screen (a user cannot see it).</summary>
+    Private SplashDeadline As Date
 
     ''' <summary>
     ''' Runs the program as its Sub Main does: My.Application with the default Form1 as the main
-    ''' form, on a new library and past the first start's questions.
+    ''' form, on a new library, as a first start with the splash on (no settings yet); the first
+    ''' start's questions are answered No once the splash has gone. The tests begin when the main
+    ''' window shows without the splash.
     ''' </summary>
     Friend Sub Launch()
-        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", "200")
-        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "NO")
-        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", "NO")
         ModDB.DBFile = NewLibrary()
         ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
+        SplashDeadline = Date.Now.AddSeconds(15)
+        Ticker = New System.Windows.Forms.Timer() With {.Interval = 50, .Enabled = True}
         AddHandler Application.Idle, AddressOf FirstIdle
         Global.eLIB.My.MyProject.Application.Run(New String() {})
     End Sub
 
+    ''' <summary>
+    ''' A later start, with the splash on as it is by default: 0 when the splash has gone and the
+    ''' main window is enabled and takes clicks.
+    ''' </summary>
+    Friend Function LaterStart() As Integer
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", "200")
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "NO")
+        Dim takes As Boolean = False
+        Dim runner As New Thread(Sub()
+                                     Run(Sub() takes = Not Application.OpenForms.OfType(Of SplashScreen1)().Any() AndAlso MainWindow.Enabled AndAlso TakesClicks(MainWindow.TreeView1))
+                                     Run(Sub() MainWindow.Close())
+                                 End Sub)
+        runner.Start()
+        Launch()
+        runner.Join()
+        Return If(takes, 0, 1)
+    End Function
+
+    Private Function SplashShown() As Boolean
+        Return Application.OpenForms.OfType(Of SplashScreen1)().Any(Function(s) s.Visible) AndAlso Date.Now < SplashDeadline
+    End Function
+
     Private Sub FirstIdle(ByVal sender As Object, ByVal e As EventArgs)
         MainWindow = Application.OpenForms.OfType(Of Form1)().FirstOrDefault()
-        If MainWindow Is Nothing OrElse Not MainWindow.Visible Then Exit Sub
+        If MainWindow Is Nothing OrElse Not MainWindow.Visible OrElse SplashShown() Then Exit Sub
         RemoveHandler Application.Idle, AddressOf FirstIdle
-        Ticker = New System.Windows.Forms.Timer() With {.Interval = 50, .Enabled = True}
+        StartSeen = Seen.ToArray()
         Ready.Set()
     End Sub
 
@@ -51,6 +78,7 @@ Friend Module Ui
     End Sub
 
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
+        If SplashShown() Then Exit Sub
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
             Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
@@ -68,6 +96,16 @@ Friend Module Ui
             target.PerformClick()
         Next
     End Sub
+
+    ''' <summary>
+    ''' Whether mouse clicks reach the control: Mono's window record, which its X11 driver asks
+    ''' before it hands on a click, says whether the window and its parents are enabled.
+    ''' </summary>
+    Friend Function TakesClicks(ByVal target As Control) As Boolean
+        Dim record As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Hwnd")
+        Dim window As Object = record.GetMethod("ObjectFromHandle").Invoke(Nothing, {target.Handle})
+        Return CBool(record.GetProperty("Enabled").GetValue(window))
+    End Function
 
     ''' <summary>The main window: the default instance that the program made.</summary>
     Friend Function MainForm() As Form1
