@@ -555,7 +555,7 @@ ISBN_REFRESH:
         ReloadListview()
     End Sub
 
-    Private Sub RatingToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles RatingToolStripMenuItem1.Click
+    Private Sub RatingToolStripMenuItem1_CheckStateChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles RatingToolStripMenuItem1.CheckStateChanged
         c_Rating = RatingToolStripMenuItem1.Checked
         ReloadListview()
     End Sub

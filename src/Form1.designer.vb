@@ -1525,6 +1525,8 @@ Partial Class Form1
         Me.ToolStripTextBox1.Alignment = System.Windows.Forms.ToolStripItemAlignment.Right
         Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
         Me.ToolStripTextBox1.Size = New System.Drawing.Size(100, 25)
+        ' Mono gives a ToolStripTextBox its preferred width, 0, unless its box has a minimum.
+        Me.ToolStripTextBox1.TextBox.MinimumSize = New System.Drawing.Size(100, 0)
         Me.ToolStripTextBox1.ToolTipText = "Enter text to be searched for ..."
         '
         'ToolStripComboBox1

@@ -64,6 +64,53 @@ Public Class SearchAndDetailsTests
     End Sub
 
     <Fact>
+    Public Sub SearchBoxHasItsWidthOnceLaidOut()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.ToolStrip1.PerformLayout()
+                   Assert.Equal(100, f.ToolStripTextBox1.Width)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RatingColumnShowsWhileItsItemIsCheckedAlsoWhenNoColumnsWereSaved()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Books.Add(Books.NewFolder(), "Alpha Book.pdf")
+                   If f.ListView1.View <> View.Details Then f.ToolStripButton3.PerformClick()
+                   If f.RatingToolStripMenuItem1.Checked Then f.RatingToolStripMenuItem1.PerformClick()
+                   ' The start reads the columns back; with none saved it checks every item.
+                   Microsoft.Win32.Registry.CurrentUser.OpenSubKey("SOFTWARE\eLIB", True).DeleteValue("ColTitle", False)
+                   f.ReadRegValues()
+                   If f.ListView1.View <> View.Details Then f.ToolStripButton3.PerformClick()
+                   Assert.True(f.RatingToolStripMenuItem1.Checked)
+                   Search(f, "Title", "Contains", "Alpha")
+                   Assert.True(f.ListView1.Columns.ContainsKey("Rating"))
+                   f.RatingToolStripMenuItem1.PerformClick()
+                   Assert.False(f.ListView1.Columns.ContainsKey("Rating"))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub SortAlphabeticallySortsAsItsMenuItemSays()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim folder As String = Books.NewFolder()
+                   Dim g As Integer = Books.Add(folder, "Gamma.pdf")
+                   Dim a As Integer = Books.Add(folder, "Alpha.pdf")
+                   Dim b As Integer = Books.Add(folder, "Beta.pdf")
+                   Search(f, "Title", "Contains", "a")
+                   If f.ListView1.View = View.Details Then f.ToolStripButton3.PerformClick()
+                   f.SortAlphabeticallyToolStripMenuItem.PerformClick()
+                   Assert.Equal({a, b, g}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) CInt(i.Tag)))
+                   f.SortByRatingToolStripMenuItem.PerformClick()
+                   Assert.Equal({g, b, a}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) CInt(i.Tag)))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SelectingABookFillsTheDetailsAndStarsAndMenusRateIt()
         Ui.Run(Sub()
                    Dim f As Form1 = Ui.MainForm()
