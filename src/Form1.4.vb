@@ -326,8 +326,9 @@ Partial Public Class Form1
                 ' or top lists always copied.
                 If CInt(NodeBeforeDrag.Tag) > 0 Then 'Move or copy one collection to another
                     ' KeyState bit 8 is the Ctrl key. Ctrl turns a move between collections into a
-                    ' copy, provided the source allowed Copy.
-                    If ((e.KeyState And 8) = 8) And (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then 'If CTRL key is pressed
+                    ' copy, provided the source allowed Copy. Mono's drag and drop leaves KeyState 0,
+                    ' so the keyboard's own state is asked too.
+                    If ((e.KeyState And 8) = 8 Or (Control.ModifierKeys And Keys.Control) = Keys.Control) And (e.AllowedEffect And DragDropEffects.Copy) = DragDropEffects.Copy Then 'If CTRL key is pressed
                         If CInt(TargetNode.Tag) > 0 Then
                             e.Effect = DragDropEffects.Copy
                         Else

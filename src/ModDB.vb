@@ -338,6 +338,9 @@ Module ModDB
         ' descendants keep pointing at those children, so only one level moves.
         sSQL = "UPDATE(" & "Collection" & ") SET ChildOf = 0, [Order] = 0 " & "WHERE CollectionId IN (SELECT CollectionId FROM Collection WHERE ChildOf = " & CollectionId & ");"
         RunSQL(sSQL)
+        ' Its memberships go with it, so that its books show under New Books unless another
+        ' collection holds them.
+        RunSQL("DELETE FROM Collection_Book WHERE CollectionId NOT IN (SELECT CollectionId FROM Collection);")
     End Sub
 
     Public Sub DB_RemoveBookFromAllCollections(ByVal BookID As Integer)

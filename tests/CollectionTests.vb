@@ -73,10 +73,18 @@ Public Class CollectionTests
                    f.FillTreeviewWithCollections()
                    Assert.Equal("Art", Child(Child(Child(f.TreeView1.Nodes("root"), "Science"), "Physics"), "Art").Text)
 
-                   ' Removing Science takes it from the library; Physics comes to the top.
+                   ' Removing Science takes it from the library; Physics comes to the top. Its book
+                   ' is in no collection any more, Physics keeps its own.
+                   Dim folder As String = Books.NewFolder()
+                   Dim alpha As Integer = Books.Add(folder, "alpha.pdf")
+                   Dim gamma As Integer = Books.Add(folder, "gamma.pdf")
+                   ModDB.DB_AddCollectionBook(science, alpha)
+                   ModDB.DB_AddCollectionBook(physics, gamma)
                    MenuOn(f, Books.Node(f, science), f.RemoveCollection)
                    Assert.Equal(0, ModDB.GetCollectionIDbyName("Science"))
                    Assert.Equal("Physics", Child(f.TreeView1.Nodes("root"), "Physics").Text)
+                   Assert.Equal({alpha}, Books.Show(f, f.TreeView1.Nodes("newbooks")))
+                   Assert.Equal({gamma}, Books.Show(f, Books.Node(f, physics)))
                End Sub)
     End Sub
 
