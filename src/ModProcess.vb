@@ -12,8 +12,9 @@ Module ModProcess
             .EnableRaisingEvents = True
             AddHandler l_myProc.Exited, AddressOf OnProcessExit
             .StartInfo.FileName = Path
-            ' Mono does not hand a document to the desktop's opener itself, so xdg-open is asked.
-            If Environment.OSVersion.Platform = PlatformID.Unix Then .StartInfo.FileName = "xdg-open" : .StartInfo.Arguments = """" & Path & """"
+            ' Mono does not hand a document to the desktop's opener itself, so xdg-open is asked,
+            ' with the path as the file system names it (a path joined with "\" is mapped).
+            If Environment.OSVersion.Platform = PlatformID.Unix Then .StartInfo.FileName = "xdg-open" : .StartInfo.Arguments = """" & IO.Path.GetFullPath(Path) & """"
             .StartInfo.ErrorDialog = True
             If WindowMaximized Then .StartInfo.WindowStyle = ProcessWindowStyle.Maximized
             .Start()

@@ -107,6 +107,13 @@ Public Class EditTests
                    Assert.Equal(2, CInt(Books.Row(a)("ReadCount")))
                    Assert.Equal("READ = 2 Times", f.Label5.Text)
                    Assert.Equal(2, Books.TimesOpened(Path.Combine(folder, "read me.pdf"), 2))
+                   ' Rename file and Move file to directory store the path joined with "\".
+                   File.WriteAllBytes(Path.Combine(folder, "moved.pdf"), New Byte(99) {})
+                   Assert.True(ModDB.DB_AddBook("moved", folder & "\moved.pdf", 1))
+                   Books.Show(f, f.TreeView1.Nodes("newbooks"))
+                   Books.SelectBooks(f, ModDB.GetBookIdFromFilename(folder & "\moved.pdf"))
+                   f.OpenWithToolStripMenuItem.PerformClick()
+                   Assert.Equal(1, Books.TimesOpened(Path.Combine(folder, "moved.pdf"), 1))
                End Sub)
     End Sub
 
