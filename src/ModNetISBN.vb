@@ -105,8 +105,9 @@ Module ModNetISBN
         Dim sPath, sFile As String
         sPath = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), Application.ProductName)
         ' Pages are cached in the application data folder under a file named by the ID. Calls
-        ' sharing an ID overwrite each other and must not overlap.
-        sFile = sPath & "\" & ID.ToString
+        ' sharing an ID overwrite each other and must not overlap. The extension keeps the file
+        ' apart from the folder of the same ID where a comic's pages are unpacked.
+        sFile = sPath & "\" & ID.ToString & ".html"
         Dim WebCredentials As Net.NetworkCredential = Nothing
         Dim WebProxied As Net.WebProxy = Nothing
 

@@ -32,7 +32,11 @@ Public Class WebTests
                    Dim f As Form1 = Ui.MainForm()
                    f.DBReload(Ui.NewLibrary())
                    Dim folder As String = Books.NewFolder()
-                   Dim a As Integer = Books.Add(folder, "kr.pdf")
+                   Dim comic As String = Path.Combine(folder, "kr.cbz")
+                   Comics.WriteCbz(comic, Comics.Pages("/"))
+                   Dim a As Integer = Comics.AddFile(comic)
+                   ' Its pages unpacked, as the scan does when it makes the covers.
+                   ModBitmap.GenerateThumbnail(comic, a)
                    Dim b As Integer = Books.Add(folder, "pp.pdf")
                    Dim c As Integer = Books.Add(folder, "odd.pdf")
                    Dim d As Integer = Books.Add(folder, "unknown.pdf")
@@ -52,6 +56,8 @@ Public Class WebTests
                    Assert.Equal("978-0-13-110362-7", row("ISBN"))
                    Assert.Equal(New Size(150, 200), ModBitmap.LoadImageFromBytes(CType(row("CoverArt"), Byte())).Size)
                    Assert.Equal("NAME = The C Programming Language", f.Label2.Text)
+                   Books.Raise(f.ListView1, "OnDoubleClick", EventArgs.Empty)
+                   Assert.Equal("Page 1/3", f.ToolStripLabel3.Text)
 
                    ' A book with an ISBN is looked up without a question, here by its ISBN-10.
                    Books.SelectBooks(f, b)
