@@ -310,7 +310,7 @@ Partial Class FormPreferences
         'NumericSmallW
         '
         Me.NumericSmallW.Location = New System.Drawing.Point(100, 32)
-        Me.NumericSmallW.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericSmallW.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericSmallW.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericSmallW.Name = "NumericSmallW"
         Me.NumericSmallW.Size = New System.Drawing.Size(70, 20)
@@ -319,7 +319,7 @@ Partial Class FormPreferences
         'NumericSmallH
         '
         Me.NumericSmallH.Location = New System.Drawing.Point(190, 32)
-        Me.NumericSmallH.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericSmallH.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericSmallH.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericSmallH.Name = "NumericSmallH"
         Me.NumericSmallH.Size = New System.Drawing.Size(70, 20)
@@ -335,7 +335,7 @@ Partial Class FormPreferences
         'NumericMediumW
         '
         Me.NumericMediumW.Location = New System.Drawing.Point(100, 62)
-        Me.NumericMediumW.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericMediumW.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericMediumW.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericMediumW.Name = "NumericMediumW"
         Me.NumericMediumW.Size = New System.Drawing.Size(70, 20)
@@ -344,7 +344,7 @@ Partial Class FormPreferences
         'NumericMediumH
         '
         Me.NumericMediumH.Location = New System.Drawing.Point(190, 62)
-        Me.NumericMediumH.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericMediumH.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericMediumH.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericMediumH.Name = "NumericMediumH"
         Me.NumericMediumH.Size = New System.Drawing.Size(70, 20)
@@ -360,7 +360,7 @@ Partial Class FormPreferences
         'NumericBigW
         '
         Me.NumericBigW.Location = New System.Drawing.Point(100, 92)
-        Me.NumericBigW.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericBigW.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericBigW.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericBigW.Name = "NumericBigW"
         Me.NumericBigW.Size = New System.Drawing.Size(70, 20)
@@ -369,7 +369,7 @@ Partial Class FormPreferences
         'NumericBigH
         '
         Me.NumericBigH.Location = New System.Drawing.Point(190, 92)
-        Me.NumericBigH.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericBigH.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericBigH.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericBigH.Name = "NumericBigH"
         Me.NumericBigH.Size = New System.Drawing.Size(70, 20)
@@ -385,7 +385,7 @@ Partial Class FormPreferences
         'NumericHugeW
         '
         Me.NumericHugeW.Location = New System.Drawing.Point(100, 122)
-        Me.NumericHugeW.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericHugeW.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericHugeW.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericHugeW.Name = "NumericHugeW"
         Me.NumericHugeW.Size = New System.Drawing.Size(70, 20)
@@ -394,7 +394,7 @@ Partial Class FormPreferences
         'NumericHugeH
         '
         Me.NumericHugeH.Location = New System.Drawing.Point(190, 122)
-        Me.NumericHugeH.Maximum = New Decimal(New Integer() {1000, 0, 0, 0})
+        Me.NumericHugeH.Maximum = New Decimal(New Integer() {256, 0, 0, 0})
         Me.NumericHugeH.Minimum = New Decimal(New Integer() {16, 0, 0, 0})
         Me.NumericHugeH.Name = "NumericHugeH"
         Me.NumericHugeH.Size = New System.Drawing.Size(70, 20)

@@ -59,6 +59,11 @@ Public Class FormPreferences
     End Sub
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        ' The main window loads the background at every start: it must be a picture, or none.
+        If TextBoxBG.Text <> "" AndAlso Not IsPicture(TextBoxBG.Text) Then
+            MsgBox("The background must be a picture, or empty for none.", MsgBoxStyle.Exclamation, "Preferences")
+            Exit Sub
+        End If
         With Form1
             .gPATH1 = TextBoxPath1.Text
             .gPATH2 = TextBoxPath2.Text
@@ -106,6 +111,16 @@ Public Class FormPreferences
         Form1.WriteSplashValue(CheckBoxSplash.Checked)
         Me.Close()
     End Sub
+
+    Private Shared Function IsPicture(ByVal File As String) As Boolean
+        Try
+            Using Picture As New Bitmap(File)
+            End Using
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
+    End Function
 
     Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
         Me.Close()

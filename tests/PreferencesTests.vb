@@ -66,8 +66,15 @@ Public Class PreferencesTests
                    Assert.Equal("127.0.0.1", ModNet.ProxyAddress)
                    Assert.False(f.vUseInternalViewer)
 
-                   ' Cancel changes nothing; the defaults come back for the other tests.
+                   ' A typed path to no picture is refused; the window stays open.
                    p = Open(f)
+                   p.TextBoxBG.Text = Path.Combine(folder, "none.png")
+                   Ui.Seen.Clear()
+                   p.OK_Button.PerformClick()
+                   Assert.Contains("must be a picture", Ui.Seen.Single())
+                   Assert.Equal(picture, Form1.ReadBG())
+
+                   ' Cancel changes nothing; the defaults come back for the other tests.
                    p.TextBoxPath1.Text = "elsewhere"
                    p.Cancel_Button.PerformClick()
                    Assert.True(f.Enabled)
