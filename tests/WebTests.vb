@@ -9,7 +9,8 @@ Public Class WebTests
 
     Public Sub New()
         For Each name As String In {"books.tsv", "version.txt"}
-            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(Data, name))
+            ' From the sources: the program's update check deletes version.txt beside the program.
+            File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "isbn-server", name), Path.Combine(Data, name))
         Next
         Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
         probe.Start()
