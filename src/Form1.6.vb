@@ -113,6 +113,12 @@ Partial Public Class Form1
         DRAGGING = True
         NodeBeforeDrag = TreeView1.SelectedNode
         DoDragDrop(e.Item, DragDropEffects.Copy Or DragDropEffects.Move)
+        ' Mono's drag takes the button's release, which would reset the list's inner item control:
+        ' it kept the dragged row as the pressed one, and the next click in the list focused that
+        ' row's old place, past the end once the drop had taken the row off. It is reset here.
+        Dim Flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim ItemControl As Reflection.FieldInfo = GetType(ListView).GetField("item_control", Flags)
+        If ItemControl IsNot Nothing Then ItemControl.FieldType.GetMethod("ResetMouseState", Flags).Invoke(ItemControl.GetValue(ListView1), Nothing)
         TreeView1.SelectedNode = NodeBeforeDrag
         DRAGGING = False
     End Sub

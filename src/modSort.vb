@@ -58,7 +58,7 @@ Module ModSort
     End Class
 
     ''' <summary>
-    ''' x comes first when its column text sorts higher, so this yields descending text order.
+    ''' x comes first when its column text sorts lower, so this yields ascending text order.
     ''' </summary>
     Public Class ListViewItemSortStringDESC
         Implements IComparer
@@ -77,7 +77,7 @@ Module ModSort
 
                 s2 = CType(y, ListViewItem).SubItems.Item(col).Text
                 s1 = CType(x, ListViewItem).SubItems.Item(col).Text
-                returnval = String.Compare(s2, s1)
+                returnval = String.Compare(s1, s2)
 
             Catch e As Exception
                 ' A missing column index or a non-ListViewItem argument compares as equal instead
@@ -104,7 +104,8 @@ Module ModSort
             Try
                 s2 = CType(y, ListViewItem).SubItems.Item(col).Text
                 s1 = CType(x, ListViewItem).SubItems.Item(col).Text
-                returnval = String.Compare(s1, s2)
+                ' Swapping the operands gives descending text order.
+                returnval = String.Compare(s2, s1)
 
             Catch e As Exception
                 returnval = 0

@@ -31,6 +31,27 @@ Public Class CollectionTests
         GetType(Form1).GetField("DRAGGING", flags).SetValue(f, False)
     End Sub
 
+    ''' <summary>
+    ''' A drag as the mouse starts it: a press on the row in the list's inner control, then a move
+    ''' that starts the drag (ListView1_ItemDrag). Inside the drag, the drop on the target as
+    ''' DragBooks makes it, and Escape to end Mono's drag loop. Returns the inner control.
+    ''' </summary>
+    Private Shared Function DragRow(ByVal f As Form1, ByVal row As ListViewItem, ByVal target As TreeNode) As Control
+        Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim list As Control = CType(GetType(ListView).GetField("item_control", flags).GetValue(f.ListView1), Control)
+        Dim at As Point = row.Bounds.Location + New Size(5, 5)
+        Books.Raise(list, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, at.X, at.Y, 0))
+        f.BeginInvoke(New MethodInvoker(Sub()
+                                            f.TreeView1.SelectedNode = target
+                                            Books.Raise(f.TreeView1, "OnDragDrop", New DragEventArgs(New DataObject(row), 0, 0, 0, DragDropEffects.Copy Or DragDropEffects.Move, DragDropEffects.Move))
+                                            Dim forms As Reflection.Assembly = GetType(Control).Assembly
+                                            Dim msg As Type = forms.GetType("System.Windows.Forms.Msg")
+                                            forms.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, {GetType(IntPtr), msg, GetType(IntPtr), GetType(IntPtr)}, Nothing).Invoke(Nothing, {f.Handle, [Enum].ToObject(msg, &H100), New IntPtr(Keys.Escape), IntPtr.Zero})
+                                        End Sub))
+        Books.Raise(list, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, at.X + 50, at.Y + 50, 0))
+        Return list
+    End Function
+
     Private Shared Function Child(ByVal parent As TreeNode, ByVal name As String) As TreeNode
         Return parent.Nodes.Cast(Of TreeNode)().Single(Function(n) n.Text = name)
     End Function
@@ -131,11 +152,19 @@ Public Class CollectionTests
                    DragBooks(f, Books.Node(f, top), Books.Node(f, shelf), DragDropEffects.Copy)
                    Assert.True(ModDB.IsAlreadyInCollection(a, shelf))
                    Assert.True(ModDB.IsAlreadyInCollection(a, top))
+                   ' The move, from a press on the last row shown (rows added Z..A, shown A..Z),
+                   ' and then a click on the list's empty part.
+                   If f.ListView1.View = View.Details Then f.ToolStripButton3.PerformClick()
+                   f.SortAlphabeticallyToolStripMenuItem.PerformClick()
                    Books.Show(f, Books.Node(f, shelf))
-                   Books.SelectBooks(f, b)
-                   DragBooks(f, Books.Node(f, shelf), Books.Node(f, top), DragDropEffects.Move)
+                   f.SortAlphabeticallyToolStripMenuItem.PerformClick()
+                   Assert.Equal({a, b}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) CInt(i.Tag)))
+                   Dim list As Control = DragRow(f, f.ListView1.Items(1), Books.Node(f, top))
                    Assert.False(ModDB.IsAlreadyInCollection(b, shelf))
                    Assert.True(ModDB.IsAlreadyInCollection(b, top))
+                   Books.Raise(list, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, list.Width - 10, list.Height - 10, 0))
+                   Books.Raise(list, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, list.Width - 10, list.Height - 10, 0))
+                   Assert.Equal({a}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) CInt(i.Tag)))
 
                    ' Remove from Collection.
                    Books.Show(f, Books.Node(f, top))

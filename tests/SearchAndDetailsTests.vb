@@ -150,6 +150,9 @@ Public Class SearchAndDetailsTests
                    Dim small As Integer = Books.Add(folder, "b.pdf", 2)
                    Dim big As Integer = Books.Add(folder, "a.pdf", 30)
                    Books.Show(f, f.TreeView1.Nodes("newbooks"))
+                   ' A first click on a text header of New Books sorts it A..Z.
+                   Books.Raise(f.ListView1, "OnColumnClick", New ColumnClickEventArgs(f.ListView1.Columns("Filename").Index))
+                   Assert.Equal(big, CInt(f.ListView1.Items(0).Tag))
                    Dim sizeColumn As Integer = f.ListView1.Columns("Size").Index
                    Books.Raise(f.ListView1, "OnColumnClick", New ColumnClickEventArgs(sizeColumn))
                    Dim first As Integer = CInt(f.ListView1.Items(0).Tag)
