@@ -19,7 +19,7 @@ Partial Public Class Form1
                 ' A tagless node is recorded as 0, since Nothing converts to 0 for an Integer.
                 If TreeView1.SelectedNode.Tag Is Nothing Then
                     ActualNodeSelected = e.Node.Tag
-                    UseWaitCursor = False
+                    Cursor = Cursors.Default
                     Exit Sub
                 End If
                 ' Reloads only when the node differs from the one last processed. Reselecting the
@@ -293,8 +293,9 @@ SETTHUMBMODE:
                 .View = Windows.Forms.View.LargeIcon
                 .BackColor = Color.WhiteSmoke
                 If CustomBG <> "" Then
-                    ' A new Bitmap is built from the file on every switch to thumbnail mode. The
-                    ' tiled setting is matched against exactly "YES".
+                    ' A new Bitmap is built from the file on every switch to thumbnail mode, and
+                    ' the last one goes. The tiled setting is matched against exactly "YES".
+                    If .BackgroundImage IsNot Nothing Then .BackgroundImage.Dispose()
                     .BackgroundImage = New Bitmap(CustomBG)
                     If BgTiled = "YES" Then
                         .BackgroundImageTiled = True
@@ -331,6 +332,7 @@ SETDETAILMODE:
             .Sorting = Windows.Forms.SortOrder.None
             .Clear()
             .BackColor = Color.White
+            If .BackgroundImage IsNot Nothing Then .BackgroundImage.Dispose()
             .BackgroundImage = Nothing
             .ForeColor = Color.Black
             .ShowGroups = False
@@ -506,7 +508,8 @@ SETDETAILMODE:
                         Case "Last Read"
                             lstitem(i).SubItems.Add(dt.Rows(i).Item("LastRead").ToString)
                         Case "Ext"
-                            lstitem(i).SubItems.Add(System.IO.Path.GetExtension(dt.Rows(i).Item("Filename").ToString).Remove(0, 1).ToUpper(CultureInfo.CurrentCulture))
+                            ' A file name without an extension gives an empty cell.
+                            lstitem(i).SubItems.Add(System.IO.Path.GetExtension(dt.Rows(i).Item("Filename").ToString).TrimStart("."c).ToUpper(CultureInfo.CurrentCulture))
                         Case "Rating"
                             lstitem(i).SubItems.Add(dt.Rows(i).Item("Rating").ToString & "/5")
                         Case "Filename"
@@ -533,6 +536,9 @@ SETDETAILMODE:
 
 
         Catch ex As Exception
+            ' The row that failed and those after it are left out, and the user is told why.
+            ReDim Preserve lstitem(i - 1)
+            MsgBox(ex.Message.ToString)
             Me.Cursor = Cursors.Default
         Finally
             ' Runs even after an error, so whatever rows were built are still shown, coloured and

@@ -262,8 +262,8 @@ Partial Public Class Form1
         'Handle output.
         Dim Res(OTable.Rows.Count - 1) As ListViewItem
         Dim Counter As Integer
-        ' Any exception in a row stops filling, and the Finally block still adds the array.
-        ' Entries after the failing row stay Nothing.
+        ' Any exception in a row stops filling: the Catch cuts the array before that row and
+        ' says why, and the Finally block adds the rows before it.
         Try 'Populate the listview with requested information.
             For Counter = 0 To OTable.Rows.Count - 1
                 Res(Counter) = New ListViewItem
@@ -309,9 +309,8 @@ Partial Public Class Form1
                             Res(Counter).SubItems.Add(OTable.Rows(Counter)("LastRead").ToString)
                         Case "Ext"
                             ' ".pdf" becomes "PDF". A file name with no extension gives an empty
-                            ' string, Remove(0, 1) throws, and the outer Catch ends the fill at
-                            ' that row.
-                            Res(Counter).SubItems.Add(Path.GetExtension(OTable.Rows(Counter)("Filename").ToString).Remove(0, 1).ToUpper(CultureInfo.CurrentCulture))
+                            ' cell.
+                            Res(Counter).SubItems.Add(Path.GetExtension(OTable.Rows(Counter)("Filename").ToString).TrimStart("."c).ToUpper(CultureInfo.CurrentCulture))
                         Case "Rating"
                             ' A rating of 3 shows as "3/5". A null rating shows as "/5".
                             Res(Counter).SubItems.Add(OTable.Rows(Counter)("Rating").ToString & "/5")
@@ -346,6 +345,8 @@ Partial Public Class Form1
                 Res(Counter).Tag = CType(OTable.Rows(Counter)("BookId"), Integer)
             Next 'Fill grid
         Catch ex As Exception
+            ReDim Preserve Res(Counter - 1)
+            MsgBox(ex.Message.ToString)
         Finally
             'Add items to the listview.
             ListView1.BeginUpdate()
@@ -408,11 +409,9 @@ Partial Public Class Form1
                                  "Author.BookId WHERE [Active]=True AND [" & tsfield & "] = " & _
                                  CInt(ts1replace) & ";"
                         ElseIf (ToolStripComboBox2.Text) = "Author" Then
-                            ' This Equals branch for Author builds a different select list from
-                            ' the other branches. The Name column read for the Author column comes
-                            ' from this select list.
-                            SQ = "SELECT Book.[Active], " & _
-                                 "Author.Name, * " & _
+                            ' The select list is the other branches' one: a "*" over both tables
+                            ' would name their two BookId columns after their tables.
+                            SQ = "SELECT Book.*, Author.Name " & _
                                  "FROM Book LEFT JOIN Author ON Book.BookId = " & _
                                  "Author.BookId WHERE (((Book.[Active])=True) AND ((" & _
                                  "Author.Name)='" & ts1replace & "'));"

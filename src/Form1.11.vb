@@ -237,6 +237,8 @@ Partial Public Class Form1
         MsgBox("There are no files to check", MsgBoxStyle.Exclamation, "Error")
       End If
     Catch ex As Exception
+      ' The check stopped at this book.
+      MsgBox(ex.Message.ToString)
     Finally
       ' Selecting the first node and then the old one makes the tree see a real selection change
       ' so the list reloads without the removed books; setting the same node again would not count
@@ -348,6 +350,7 @@ Partial Public Class Form1
             Title = BRow("Title").ToString()
             ' Books that already hold this value are not written.
             If New_Value <> Old_Value Then
+              Dim Cell As String = New_Value
               ' A blank or whitespace entry clears the field instead of storing spaces.
               If Trim(New_Value) = "" Or New_Value = vbNullString Then
                 ModDB.DB_Book_SetAuthor(cbID, "NULL")
@@ -355,11 +358,12 @@ Partial Public Class Form1
                 Try
                   ModDB.DB_Book_SetAuthor(cbID, New_Value)
                 Catch ex As Exception
-                  ' A failed write shows "ERROR !" in the list cell.
-                  New_Value = "ERROR !"
+                  ' A failed write shows "ERROR !" in this book's list cell; the next books still
+                  ' get the value entered.
+                  Cell = "ERROR !"
                 End Try
               End If
-              SetSubItemValue(lvitem, "Author", New_Value)
+              SetSubItemValue(lvitem, "Author", Cell)
             End If
           Next
         End If
@@ -392,16 +396,17 @@ Partial Public Class Form1
             Old_Value = BRow(col).ToString()
             Title = BRow("Title").ToString()
             If New_Value <> Old_Value Then
+              Dim Cell As String = New_Value
               If Trim(New_Value) = "" Or New_Value = vbNullString Then
                 ModDB.DB_Book_SetYear(cbID, "NULL")
               Else
                 Try
                   ModDB.DB_Book_SetYear(cbID, New_Value)
                 Catch ex As Exception
-                  New_Value = "ERROR !"
+                  Cell = "ERROR !"
                 End Try
               End If
-              SetSubItemValue(lvitem, col, New_Value)
+              SetSubItemValue(lvitem, col, Cell)
             End If
           Next
         End If
@@ -433,16 +438,17 @@ Partial Public Class Form1
             Old_Value = BRow(col).ToString()
             Title = BRow("Title").ToString()
             If New_Value <> Old_Value Then
+              Dim Cell As String = New_Value
               If Trim(New_Value) = "" Or New_Value = vbNullString Then
                 ModDB.DB_Book_SetPublisher(cbID, "NULL")
               Else
                 Try
                   ModDB.DB_Book_SetPublisher(cbID, New_Value)
                 Catch ex As Exception
-                  New_Value = "ERROR !"
+                  Cell = "ERROR !"
                 End Try
               End If
-              SetSubItemValue(lvitem, col, New_Value)
+              SetSubItemValue(lvitem, col, Cell)
             End If
           Next
         End If

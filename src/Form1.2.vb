@@ -223,8 +223,9 @@ Partial Public Class Form1
         'Write Settings
         WriteRegValues()
 
-        ' Controls are disposed before the temp folder is deleted.
-        For Each ctl As Control In Me.Controls 'Disposes PictureboxContainer
+        ' Controls are disposed before the temp folder is deleted. The loop goes over a copy,
+        ' since each disposed control leaves Me.Controls.
+        For Each ctl As Control In Me.Controls.Cast(Of Control)().ToArray() 'Disposes PictureboxContainer
             ctl.Dispose()
 
         Next

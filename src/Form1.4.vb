@@ -122,9 +122,9 @@ Partial Public Class Form1
                     If TargetNode Is Nothing Then 'If the mouse is not over a targetNode, return drag node to original tree
                         DropTree.Nodes.Add(DragNode)
                     Else
-                        ' A target with the same text as the dragged node puts it directly under
-                        ' the root instead.
-                        If TargetNode.Text = DragNode.Text Then 'The dragged node has already been added to that position in the tree
+                        ' The dragged node itself as the target puts it directly under the root
+                        ' instead; a namesake collection takes it like any other.
+                        If TargetNode Is DragNode Then 'The dragged node has already been added to that position in the tree
 
                             TreeView1.Nodes(0).Nodes.Add(DragNode)
                         Else
@@ -243,6 +243,11 @@ Partial Public Class Form1
                 Dim APoint As New Point(.X, .Y)
                 Dim DropPoint As Point = CType(sender, TreeView).PointToClient(APoint)
                 TargetNode = DropTree.GetNodeAt(DropPoint)
+                ' Below the last node there is nothing to drop on.
+                If TargetNode Is Nothing Then
+                    e.Effect = DragDropEffects.None
+                    Exit Sub
+                End If
                 ' Fixed nodes refuse a dropped collection, except the root (-2), which is left out
                 ' of this list.
                 If TargetNode.Tag.ToString = "-1" _
@@ -319,6 +324,10 @@ Partial Public Class Form1
                 Dim APoint As New Point(.X, .Y)
                 Dim DropPoint As Point = CType(sender, TreeView).PointToClient(APoint)
                 TargetNode = DropTree.GetNodeAt(DropPoint)
+                If TargetNode Is Nothing Then
+                    e.Effect = DragDropEffects.None
+                    Exit Sub
+                End If
                 DropTree.SelectedNode = TargetNode 'Set Treview hilite to show target node
 
                 ' The effect depends on where the books came from. From a collection (Tag > 0)

@@ -19,11 +19,11 @@ Partial Public Class Form1
             vSort = "DESC"
         End If
         If Query = "" Then
-            sSQL = "SELECT B.Title, B.CoverArt, B.BookId FROM Book B INNER JOIN Collection_Book C ON C.BookId = B.BookId WHERE C.CollectionId = " & CollectionID.ToString(CultureInfo.CurrentCulture) & " AND B.Active=True ORDER BY B.Title " & vSort
+            sSQL = "SELECT B.Title, B.CoverArt, B.BookId, B.Filename FROM Book B INNER JOIN Collection_Book C ON C.BookId = B.BookId WHERE C.CollectionId = " & CollectionID.ToString(CultureInfo.CurrentCulture) & " AND B.Active=True ORDER BY B.Title " & vSort
 
         Else
             ' A custom Query replaces the whole statement and CollectionID is ignored. It must
-            ' return BookId, Title and CoverArt, which the loop reads.
+            ' return BookId, Title, CoverArt and Filename, which the loop reads.
             sSQL = Query
         End If
 
@@ -48,8 +48,7 @@ Partial Public Class Form1
                     If Not TMPT.Rows(i).IsNull("Title") Then
                         .Text = TMPT.Rows(i)("Title").ToString
                     Else
-                        ' The Filename column comes only from a caller-supplied Query. The default
-                        ' query returns just Title, CoverArt and BookId.
+                        ' A book without a title is shown by its file name.
                         .Text = Path.GetFileNameWithoutExtension(TMPT.Rows(i)("Filename").ToString)
                     End If
                     If Not TMPT.Rows(i).IsNull("CoverArt") Then
@@ -66,7 +65,9 @@ Partial Public Class Form1
             Next
 
         Catch ex As Exception
-
+            ' The items not made are left out, and the user is told why.
+            ListArray = Array.FindAll(ListArray, Function(Item) Item IsNot Nothing)
+            MsgBox(ex.Message.ToString)
         Finally
 
             ListView1.BeginUpdate()
@@ -226,8 +227,9 @@ Partial Public Class Form1
                     Case Else
                         WebBrowser1.Navigate(vfilepath)
                         ' Pumps messages until the browser shows the requested file, compared
-                        ' case-insensitively. It also stops when the form loses focus or the
-                        ' browser is disposed. There is no other way out of the loop.
+                        ' case-insensitively. It also stops when the focus leaves the form and
+                        ' its controls, or the browser is disposed. There is no other way out of
+                        ' the loop.
                         While (Not WebBrowser1.IsDisposed)
                             My.Application.DoEvents()
                             If LCase(WebBrowser1.Url.LocalPath) = LCase(vfilepath) Then
@@ -236,7 +238,7 @@ Partial Public Class Form1
                                 WebBrowser1.Focus()
                                 Me.TabControl1.TabPages(1).ToolTipText = Path.GetFileNameWithoutExtension(vfilepath)
                                 Exit While
-                            ElseIf Not Me.Focused Then
+                            ElseIf Not Me.ContainsFocus Then
                                 Exit While
                             End If
                         End While
@@ -395,11 +397,13 @@ Partial Public Class Form1
                 ' A selected row is painted Highlight when the list has focus and light gray when
                 ' it does not.
                 If (e.Item.Selected And ListView1.Focused) Then
-                    e.Graphics.FillRectangle(New SolidBrush(SystemColors.Highlight), e.Bounds)
+                    e.Graphics.FillRectangle(SystemBrushes.Highlight, e.Bounds)
                 ElseIf (e.Item.Selected And Not ListView1.Focused) Then
-                    e.Graphics.FillRectangle(New SolidBrush(Color.LightGray), e.Bounds)
+                    e.Graphics.FillRectangle(Brushes.LightGray, e.Bounds)
                 Else
-                    e.Graphics.FillRectangle(New SolidBrush(e.Item.BackColor), e.Bounds)
+                    Using ItemBrush As New SolidBrush(e.Item.BackColor)
+                        e.Graphics.FillRectangle(ItemBrush, e.Bounds)
+                    End Using
                 End If
                 ' Draw the rating image.
                 If Not e.SubItem.Text Is Nothing Then
@@ -576,12 +580,18 @@ Partial Public Class Form1
                 Cursor = Cursors.WaitCursor
                 ' Disabling the form blocks input while the copy runs on the UI thread.
                 Enabled = False
-                IO.File.Copy(ModDB.DBFile, fd1.FileName, True)
-                ' After the copy the app switches to the new file, so later edits go there and the
-                ' original stays as it was at copy time.
-                ModDB.DBFile = IO.Path.GetFullPath(fd1.FileName)
-                ' Without rebuilding the connection string, queries would still hit the old file.
-                ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
+                Try
+                    IO.File.Copy(ModDB.DBFile, fd1.FileName, True)
+                    ' After the copy the app switches to the new file, so later edits go there and
+                    ' the original stays as it was at copy time.
+                    ModDB.DBFile = IO.Path.GetFullPath(fd1.FileName)
+                    ' Without rebuilding the connection string, queries would still hit the old
+                    ' file.
+                    ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
+                Catch ex As Exception
+                    ' The library stays on its file, e.g. when that is the file chosen.
+                    MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "Error")
+                End Try
                 Enabled = True
                 Cursor = Cursors.Default
             End If

@@ -196,8 +196,13 @@ Partial Public Class Form1
         End Try
 
         ' Image 0 is a filled star and image 1 an empty one. Rating N fills the first N stars, and
-        ' values outside 0 to 5 show all stars empty.
-        Select Case CInt(row("Rating"))
+        ' values outside 0 to 5 show all stars empty, as does a missing row (-1).
+        Dim Rating As Integer = -1
+        Try
+            Rating = CInt(row("Rating"))
+        Catch ex As Exception
+        End Try
+        Select Case Rating
             Case 0
                 PictureBoxStar1.Image = ImageListStar.Images.Item(1)
                 PictureBoxStar2.Image = ImageListStar.Images.Item(1)
@@ -243,13 +248,15 @@ Partial Public Class Form1
         End Select
         ' CurrentStar is what Panel1_MouseLeave restores after a hover preview, and what the star
         ' click handlers overwrite.
-        CurrentStar = CInt(row("Rating"))
+        CurrentStar = Rating
 
         Try
             ' vbNullString compares equal to "" in VB string comparison, so both tests are the
             ' same non-empty check.
             If row("ISBN").ToString <> "" Or row("ISBN").ToString <> vbNullString Then
                 ISBNLabel.Text = "ISBN : " & row("ISBN").ToString
+            Else
+                ISBNLabel.Text = ""
             End If
         Catch ex As Exception
             ISBNLabel.Text = ""
@@ -380,6 +387,8 @@ Partial Public Class Form1
         Try
             If BookRow("ISBN").ToString <> "" Or BookRow("ISBN").ToString <> vbNullString Then
                 ISBNLabel.Text = "ISBN : " & BookRow("ISBN").ToString
+            Else
+                ISBNLabel.Text = ""
             End If
         Catch ex As Exception
             ISBNLabel.Text = ""

@@ -327,10 +327,11 @@ Partial Public Class Form1
 
                     ' The clipboard is read again for every selected book, so each one gets its
                     ' own bitmap of the same picture.
-                    MySmallPic = CType(ModBitmap.LoadImageFromBytes(ModBitmap.GetBytesFromImageInClipboard()), Bitmap)
+                    Dim FullPic As Bitmap = CType(ModBitmap.LoadImageFromBytes(ModBitmap.GetBytesFromImageInClipboard()), Bitmap)
                     ' The cover is always scaled to 150 x 200 whatever the source proportions, and
                     ' the database stores this thumbnail rather than the full clipboard image.
-                    MySmallPic = CType(MySmallPic.GetThumbnailImage(150, 200, Nothing, IntPtr.Zero), Bitmap)
+                    MySmallPic = CType(FullPic.GetThumbnailImage(150, 200, Nothing, IntPtr.Zero), Bitmap)
+                    FullPic.Dispose()
                     ModDB.DB_Book_SetCoverArt(CurrentLoadedBookId, ModBitmap.GetBytesFromImage(MySmallPic))
                     ' The old image under "Val" + id is removed first so there is only one image
                     ' for that key and the item shows the new cover.

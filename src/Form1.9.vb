@@ -73,7 +73,7 @@ Partial Public Class Form1
                                     Case MsgBoxResult.Yes
                                         ' The old target is deleted before the rename. The
                                         ' database and the list are updated only if the rename
-                                        ' succeeds, because any exception skips to the empty
+                                        ' succeeds, because any exception skips to the
                                         ' Catch.
                                         FileSystem.Kill(DstFile)
                                         FileSystem.Rename(currentRow("Filename").ToString, DstFile)
@@ -99,7 +99,8 @@ Partial Public Class Form1
                             MsgBox("Error : File you're trying to move cannot be located on disk.")
                         End If
                     Catch ex As Exception
-
+                        ' The file stays where it was.
+                        MsgBox(ex.Message.ToString)
                     End Try
                 End If
             Next
@@ -167,7 +168,8 @@ Partial Public Class Form1
                             End If
 
                         Catch ex As Exception
-
+                            ' The file keeps its old name.
+                            MsgBox(ex.Message.ToString)
                         End Try
                     End If
                 Else
@@ -293,9 +295,9 @@ Partial Public Class Form1
                                 End If
                             End Try
                         Next SelectedItem
-                        Me.ListView1.EndUpdate()
                     Catch ex As Exception
                     Finally
+                        Me.ListView1.EndUpdate()
                         ' The deleted items were the selection, so the detail labels are cleared
                         ' instead of being refreshed.
                         CleanLabels()
@@ -400,6 +402,10 @@ Partial Public Class Form1
     End Sub
 
     Private Sub AutoUpdateToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles AutoUpdateToolStripMenuItem.Click
+        If Not ABookIsSelected() Then
+            MsgBox("Please select an item in the list before using an option.", MsgBoxStyle.Exclamation, "Warning")
+            Exit Sub
+        End If
         Me.Cursor = Cursors.WaitCursor
 
         Dim selectedItem As ListViewItem = Me.ListView1.SelectedItems.Item(0)

@@ -8,11 +8,15 @@ Public Class FrmMoveToColl
     Private vRELOAD As Boolean
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        If TreeView1.SelectedNode Is Nothing Then
+            MsgBox("Please select a collection")
+            Exit Sub
+        End If
         DialogResult = Windows.Forms.DialogResult.OK
 
         Dim TreeViewAct As Integer
         ' The collection selected in the main window; Move removes the books from it, which is why
-        ' every moved item also leaves the list.
+        ' a book moved to another collection also leaves the list.
         TreeViewAct = Form1.TreeView1.SelectedNode.Tag
         Cursor = Cursors.WaitCursor
 
@@ -43,8 +47,11 @@ Public Class FrmMoveToColl
                 With Form1.ListView1.SelectedItems
                     For Each item As ListViewItem In Form1.ListView1.SelectedItems
                         If Not IsAlreadyInCollection(item.Tag, xCollectionId) Then DB_AddCollectionBook(xCollectionId, item.Tag)
-                        DB_RemoveBookFromCollection(item.Tag, TreeViewAct)
-                        item.Remove()
+                        ' A move to the collection shown leaves the book where it is.
+                        If xCollectionId <> TreeViewAct Then
+                            DB_RemoveBookFromCollection(item.Tag, TreeViewAct)
+                            item.Remove()
+                        End If
                     Next
                 End With
                 Form1.ListView1.EndUpdate()

@@ -26,10 +26,10 @@ Module ModCBZCBR
 
     Dim BtpDir As String
     Dim LargePic As New Bitmap(150, 200)
-    ' The cover is the first name after sorting. With no image entries this call throws or returns
-    ' Nothing, and indexing Nothing throws before the Try.
+    ' The cover is the first name after sorting. With no image entries there is no cover.
     Dim CBFilesp As Array = GetFilenamesCBArchive(archiveFilename)
     Dim CBFileName As String
+    If CBFilesp Is Nothing Then Return Nothing
 
     'Saviez vous que lorsque l'on lance une commande pour generer un array dynamiquement celui ci commence TOUJOURS A ZERO (0) ???
     CBFileName = CBFilesp(0)
@@ -42,7 +42,10 @@ Module ModCBZCBR
       ' Only larger images are resized, and always to exactly 150 x 200, so 1000 x 1500 becomes
       ' 150 x 200 and the aspect ratio is lost.
       If LargePic.Width > 150 Or LargePic.Height > 200 Then
+        Dim Original As Image = LargePic
         LargePic = Resize(LargePic, 150, 200)
+        ' The file's own picture goes once the smaller copy is made.
+        If LargePic IsNot Original Then Original.Dispose()
       End If
     Catch Err As Exception
       LargePic = Nothing
@@ -121,7 +124,6 @@ Module ModCBZCBR
 
         End While
 
-        ' Unlike the CBR branch, the sort below has no Try, so an archive with no images throws.
         If Not zipStream Is Nothing Then
           zipStream.Close()
         End If
@@ -129,8 +131,8 @@ Module ModCBZCBR
           fsInput.Close()
         End If
 
-        ' Trier le tableau
-        System.Array.Sort(Items)
+        ' Trier le tableau (with no images Items is Nothing, as in the CBR branch)
+        If Items IsNot Nothing Then System.Array.Sort(Items)
     End Select
     Return Items
   End Function

@@ -657,6 +657,8 @@ Module ModDB
             ' The compacted copy is written beside the original before it takes the original's
             ' name.
             dst = DBFile & ".tmp"
+            ' A copy left by an earlier compaction that did not finish would stop this one.
+            If System.IO.File.Exists(dst) Then System.IO.File.Delete(dst)
             If System.IO.File.Exists(src) Then
                 Dim dbe As dao.DBEngine
                 dbe = New dao.DBEngine

@@ -27,8 +27,11 @@ Module ModNet
         Catch ex As Exception
 
         Finally
-            ' eventually erase file
-            System.IO.File.Delete(filePath)
+            ' eventually erase file (an error is caught above already)
+            Try
+                System.IO.File.Delete(filePath)
+            Catch ex As Exception
+            End Try
         End Try
 
         ' Get proxy configuration
@@ -56,14 +59,15 @@ Module ModNet
             ' Set credentials by settings
             myWebPoxy.Credentials = credential
             ' Create WebClient class 
-            Dim Client As New WebClient           ' New instance of webclient 
-            Client.Proxy = myWebPoxy              ' Update some properties of the object : set proxy
-            Client.Credentials = credential       ' Same than proxy but for this instance
-            ' This replaces the client's credentials set above with the user's default
-            ' credentials. The proxy keeps its own credentials.
-            Client.UseDefaultCredentials = True   ' Use user settings
-            ' Download version file for current version :
-            Client.DownloadFile(eLIBversion, filePath)
+            Using Client As New WebClient         ' New instance of webclient 
+                Client.Proxy = myWebPoxy              ' Update some properties of the object : set proxy
+                Client.Credentials = credential       ' Same than proxy but for this instance
+                ' This replaces the client's credentials set above with the user's default
+                ' credentials. The proxy keeps its own credentials.
+                Client.UseDefaultCredentials = True   ' Use user settings
+                ' Download version file for current version :
+                Client.DownloadFile(eLIBversion, filePath)
+            End Using
             ' enable to check for file to be deleted
             My.Application.DoEvents()
         Catch ex As Exception
@@ -75,9 +79,9 @@ Module ModNet
             ' The file was deleted before downloading, so it exists only if this call's download
             ' succeeded. Otherwise this box follows the connection error.
             If System.IO.File.Exists(filePath) Then
-                ' Load update file
-                Dim CurrentVersion As Integer = Trim(System.IO.File.ReadAllText(filePath)).Replace(".", "")
-                Dim MyVersion As Integer = Trim(String.Format("{0}", My.Application.Info.Version.ToString)).Replace(".", "")
+                ' Load update file; versions compare part by part, a missing part counting as 0
+                Dim CurrentVersion As New Version(String.Join(".", (Trim(System.IO.File.ReadAllText(filePath)) & ".0.0.0").Split("."c), 0, 4))
+                Dim MyVersion As Version = My.Application.Info.Version
                 If CurrentVersion > MyVersion Then
                     MsgBox("A new version is available (" & CurrentVersion.ToString & "), you have version " & MyVersion.ToString & ".", MsgBoxStyle.Information, "New version")
                 ElseIf CurrentVersion < MyVersion Then
@@ -88,10 +92,14 @@ Module ModNet
             End If
 
         Catch ex As Exception
-
+            ' The file did not hold a version.
+            MsgBox("There has been a problem checking the version of eLIB, please retry later.", MsgBoxStyle.Critical, "Cannot retrieve last version")
         Finally
             ' delete version file if still exists
-            System.IO.File.Delete(filePath)
+            Try
+                System.IO.File.Delete(filePath)
+            Catch ex As Exception
+            End Try
             ' end : set back normal cursor
             Form1.Cursor = Cursors.Default
         End Try

@@ -61,10 +61,10 @@ Module ModNetISBN
         'bVerifySum = True if checksum verifies ; false otherwise
         Dim nSum As Integer
 
+        ' Nine digits and a check digit (X for 10), or it does not verify.
+        If Not s Like StrDup(9, "#") & "[0-9Xx]" Then Return False
         nSum = 0
         For i As Integer = 10 To 2 Step -1
-            ' Each body digit goes through Convert.ToInt32, so a non-digit in positions 1 to 9
-            ' throws instead of returning False.
             nSum += Convert.ToInt32(Mid(s, 10 - (i - 1), 1)) * i
         Next i
 
@@ -428,11 +428,13 @@ Module ModNetISBN
                             Tmp_CoverURL = TmpD(5)
                         End If
                         Try
-                            bmpTMPcover = DownloadPIC(Tmp_CoverURL)
+                            Dim Original As Image = DownloadPIC(Tmp_CoverURL)
                             ' When DownloadPIC returns Nothing this call throws, and the catch
                             ' leaves no cover. Thumbnails are always 150 by 200 whatever the
                             ' original proportions.
-                            bmpTMPcover = bmpTMPcover.GetThumbnailImage(150, 200, Nothing, IntPtr.Zero)
+                            bmpTMPcover = Original.GetThumbnailImage(150, 200, Nothing, IntPtr.Zero)
+                            ' The original holds the shared download file until it is disposed.
+                            Original.Dispose()
                         Catch ex As Exception
 
                         End Try

@@ -17,7 +17,11 @@ Module ModProcess
             If Environment.OSVersion.Platform = PlatformID.Unix Then .StartInfo.FileName = "xdg-open" : .StartInfo.Arguments = """" & IO.Path.GetFullPath(Path) & """"
             .StartInfo.ErrorDialog = True
             If WindowMaximized Then .StartInfo.WindowStyle = ProcessWindowStyle.Maximized
-            .Start()
+            Try
+                .Start()
+            Catch ex As System.ComponentModel.Win32Exception
+                ' No program opens the file (Windows' error dialog has said so); nothing was started.
+            End Try
         End With
     End Sub
 

@@ -13,7 +13,7 @@ Module ModRegistry
 
         ' Any hive not listed below falls back to ClassesRoot.
         Dim baseKey As RegistryKey = Registry.ClassesRoot
-        Dim ChildKey As RegistryKey
+        Dim ChildKey As RegistryKey = Nothing
         Dim strName As String = ""
 
         Select Case Hive
@@ -52,6 +52,7 @@ Module ModRegistry
             If ErrInfo = "" And strName = "" Then
                 ErrInfo = "No value found for requested registry key"
             End If
+            If ChildKey IsNot Nothing Then ChildKey.Close()
         End Try
         Return strName
     End Function
@@ -84,6 +85,7 @@ Module ModRegistry
                 RgKey = baseKey.CreateSubKey(SubKeyName)
             End If
             RgKey.SetValue(ValueName, Value.ToString(CultureInfo.CurrentCulture))
+            RgKey.Close()
             RegSuccess = True
         Catch ex As Exception
             ' Any failure, including denied access, returns False with no detail.

@@ -364,7 +364,7 @@ Module ModSort
                         Case 2
                             retVal = CType(ChangedString.Replace(".", "") & "0000000", Integer)
                         Case Else
-                            retVal = CType(ChangedString.Replace(".", ""), Integer)
+                            retVal = CType(ChangedString.Replace(".", "") & "000000", Integer)
                     End Select
                 Else
                     ' For example, "2 TB" gives 2000000000.

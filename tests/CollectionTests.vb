@@ -93,6 +93,28 @@ Public Class CollectionTests
                    Books.Raise(f.TreeView1, "OnDragDrop", New DragEventArgs(New DataObject(Books.Node(f, art)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
                    f.FillTreeviewWithCollections()
                    Assert.Equal("Art", Child(Child(Child(f.TreeView1.Nodes("root"), "Science"), "Physics"), "Art").Text)
+                   ' Onto a collection of the same name, it nests there too, in the tree as in the
+                   ' library.
+                   ModDB.DB_AddCollection("Twin", 0, 0)
+                   Dim twin As Integer = ModDB.GetCollectionIDbyName("Twin")
+                   ModDB.DB_Collection_SetName(twin, "Twin 1")
+                   ModDB.DB_AddCollection("Twin", 0, 0)
+                   Dim twin2 As Integer = ModDB.GetCollectionIDbyName("Twin")
+                   ModDB.DB_Collection_SetName(twin, "Twin")
+                   f.FillTreeviewWithCollections()
+                   f.TreeView1.SelectedNode = Books.Node(f, twin2)
+                   Books.Raise(f.TreeView1, "OnDragDrop", New DragEventArgs(New DataObject(Books.Node(f, twin)), 0, 0, 0, DragDropEffects.Move, DragDropEffects.Move))
+                   Assert.Same(Books.Node(f, twin2), Books.Node(f, twin).Parent)
+                   f.FillTreeviewWithCollections()
+                   Assert.Same(Books.Node(f, twin2), Books.Node(f, twin).Parent)
+                   ' Over the empty part of the tree below its last node, a drag drops nothing.
+                   Dim below As Point = f.TreeView1.PointToScreen(New Point(5, f.TreeView1.ClientSize.Height - 2))
+                   Assert.Null(f.TreeView1.GetNodeAt(f.TreeView1.PointToClient(below)))
+                   For Each dragged As Object In {Books.Node(f, twin), New ListViewItem("a book")}
+                       Dim over As New DragEventArgs(New DataObject(dragged), 0, below.X, below.Y, DragDropEffects.Move, DragDropEffects.Move)
+                       Books.Raise(f.TreeView1, "OnDragOver", over)
+                       Assert.Equal(DragDropEffects.None, over.Effect)
+                   Next
 
                    ' Removing Science takes it from the library; Physics comes to the top. Its book
                    ' is in no collection any more, Physics keeps its own.
@@ -144,6 +166,19 @@ Public Class CollectionTests
                    dialog.TreeView1.SelectedNode = dialog.TreeView1.Nodes.Find(top.ToString(), True).First()
                    dialog.OK_Button.PerformClick()
                    Assert.Equal({b}, Books.Show(f, Books.Node(f, shelf)))
+                   Assert.Equal({a}, Books.Show(f, Books.Node(f, top)))
+                   ' A move to the collection shown leaves the book there; OK without a collection
+                   ' chosen asks for one.
+                   Books.SelectBooks(f, a)
+                   f.MoveToCollectionToolStripMenuItem.PerformClick()
+                   dialog = Application.OpenForms.OfType(Of FrmMoveToColl)().Last()
+                   dialog.TreeView1.SelectedNode = Nothing
+                   Ui.Seen.Clear()
+                   dialog.OK_Button.PerformClick()
+                   Assert.Equal("eLIB: Please select a collection", Ui.Seen.Single())
+                   dialog.TreeView1.SelectedNode = dialog.TreeView1.Nodes.Find(top.ToString(), True).First()
+                   dialog.OK_Button.PerformClick()
+                   Assert.Equal({a}, f.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) CInt(i.Tag)))
                    Assert.Equal({a}, Books.Show(f, Books.Node(f, top)))
 
                    ' Dragging books: a copy with Ctrl, a move without.

@@ -60,6 +60,7 @@ Public Class ComicTests
                        ModDB.DB_AddCollectionBook(shelf, id)
                    Next
                    f.FillTreeviewWithCollections()
+                   Assert.Null(ModCBZCBR.GetCBThumb(Path.Combine(folder, "d.cbz"), ids(3)))
                    For Each thumbnails As Boolean In {True, False}
                        If (f.ListView1.View = View.LargeIcon) <> thumbnails Then f.ToolStripButton3.PerformClick()
                        Books.Show(f, Books.Node(f, shelf))

@@ -34,10 +34,19 @@ Public Class EditTests
                    Assert.Equal(1996, CInt(row("Year")))
                    Assert.Equal("MIT Press", row("Publisher"))
 
-                   ' A year that is not a number is not stored.
+                   ' A year that is not a number is not stored; a cancelled box stores nothing.
                    Ui.Answers.Enqueue("next year")
                    f.YearToolStripMenuItem1.PerformClick()
                    Assert.Equal(1996, CInt(Books.Row(a)("Year")))
+                   f.AuthorToolStripMenuItem1.PerformClick()
+                   Assert.Equal("Harold Abelson", Books.Row(a)("Name"))
+
+                   ' Auto-Update with no book selected asks for one.
+                   Books.SelectBooks(f)
+                   Ui.Seen.Clear()
+                   f.AutoUpdateToolStripMenuItem.PerformClick()
+                   Assert.Contains("Please select an item in the list", Ui.Seen.Single())
+                   Books.SelectBooks(f, a)
 
                    Ui.Answers.Enqueue("OK")
                    f.ClearEBookInfosToolStripMenuItem.PerformClick()
@@ -114,6 +123,15 @@ Public Class EditTests
                    Books.SelectBooks(f, ModDB.GetBookIdFromFilename(folder & "\moved.pdf"))
                    f.OpenWithToolStripMenuItem.PerformClick()
                    Assert.Equal(1, Books.TimesOpened(Path.Combine(folder, "moved.pdf"), 1))
+                   ' With no program to open it, the book is only marked read.
+                   Dim searchPath As String = Environment.GetEnvironmentVariable("PATH")
+                   Environment.SetEnvironmentVariable("PATH", folder)
+                   Try
+                       f.OpenWithToolStripMenuItem.PerformClick()
+                   Finally
+                       Environment.SetEnvironmentVariable("PATH", searchPath)
+                   End Try
+                   Assert.Equal(2, CInt(Books.Row(ModDB.GetBookIdFromFilename(folder & "\moved.pdf"))("ReadCount")))
                End Sub)
     End Sub
 

@@ -32,6 +32,51 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub ListsShowBooksWithoutExtensionOrTitleAndSayWhyTheyStopShort()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim folder As String = Books.NewFolder()
+                   Dim noExt As Integer = Books.Add(folder, "b.pdf")
+                   File.Move(Path.Combine(folder, "b.pdf"), Path.Combine(folder, "README"))
+                   ModDB.DB_Book_SetFilename(noExt, Path.Combine(folder, "README"))
+                   Dim untitled As Integer = Books.Add(folder, "a.pdf")
+                   ModDB.RunSQL("UPDATE Book SET Title = NULL WHERE BookId = " & untitled)
+                   Dim last As Integer = Books.Add(folder, "c.pdf")
+                   ModDB.DB_AddCollection("Shelf", 0, 0)
+                   Dim shelf As Integer = ModDB.GetCollectionIDbyName("Shelf")
+                   For Each id As Integer In {noExt, untitled, last}
+                       ModDB.DB_AddCollectionBook(shelf, id)
+                   Next
+                   f.FillTreeviewWithCollections()
+                   If f.ListView1.View <> View.Details Then f.ToolStripButton3.PerformClick()
+                   f.ExtensionToolStripMenuItem.Checked = True
+                   ' Details: the file without an extension has an empty Ext cell.
+                   Dim ext As Func(Of Integer, String) = Function(id) f.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) CInt(i.Tag) = id).SubItems(f.ListView1.Columns("Ext").Index).Text
+                   Assert.Equal({noExt, untitled, last}, Books.Show(f, Books.Node(f, shelf)).OrderBy(Function(x) x))
+                   Assert.Equal("", ext(noExt))
+                   f.ToolStripComboBox2.Text = "Filename"
+                   f.ToolStripComboBox1.Text = "Contains"
+                   f.ToolStripTextBox1.Text = "/"
+                   f.ToolStripButton4.PerformClick()
+                   Assert.Equal(3, f.ListView1.Items.Count)
+                   Assert.Equal("", ext(noExt))
+                   ' Thumbnails: the book without a title shows its file name.
+                   f.ToolStripButton3.PerformClick()
+                   Books.Show(f, Books.Node(f, shelf))
+                   Assert.Equal("a", f.ListView1.Items.Cast(Of ListViewItem)().Single(Function(i) CInt(i.Tag) = untitled).Text)
+                   ' A row that cannot be shown ends the list there, with a message.
+                   f.ToolStripButton3.PerformClick()
+                   ModDB.RunSQL("UPDATE Book SET Size = NULL WHERE BookId = " & last)
+                   Ui.Seen.Clear()
+                   Assert.Equal({noExt, untitled}, Books.Show(f, Books.Node(f, shelf)).OrderBy(Function(x) x))
+                   f.ToolStripButton4.PerformClick()
+                   Assert.Equal(2, f.ListView1.Items.Count)
+                   Assert.Equal(2, Ui.Seen.Count)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub JetSqlIsTranslatedForSqlite()
         ' TOP becomes a LIMIT, UPDATE(Table) loses its parentheses, Collection.Order gets brackets,
         ' and none of it happens inside a string.

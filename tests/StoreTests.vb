@@ -36,6 +36,31 @@ Public Class StoreTests
     End Sub
 
     <Fact>
+    Public Sub SaveAsCopiesTheLibraryAndGoesOnInTheCopy()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   Dim library As String = Ui.NewLibrary()
+                   f.DBReload(library)
+                   Dim a As Integer = Books.Add(Books.NewFolder(), "a.pdf")
+                   Dim copy As String = Path.Combine(Books.NewFolder(), "copy.dat")
+                   Ui.Answers.Enqueue(copy)
+                   f.CollectionSaveAsToolStripMenuItem.PerformClick()
+                   Assert.Equal(copy, ModDB.DBFile)
+                   ModDB.DB_Book_SetTitle(a, "In the copy")
+                   Assert.Equal("In the copy", Books.Row(a)("Title"))
+                   ' Onto the library's own file: a message, and the window goes on.
+                   Ui.Seen.Clear()
+                   Ui.Answers.Enqueue(copy)
+                   Ui.Answers.Enqueue("OK")
+                   f.CollectionSaveAsToolStripMenuItem.PerformClick()
+                   Assert.Equal(copy, ModDB.DBFile)
+                   Assert.StartsWith("Error: ", Ui.Seen.Last())
+                   Assert.True(f.Enabled)
+                   Assert.Equal(Cursors.Default, f.Cursor)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DeleteFileDeletesTheSelectedFilesOnlyWhenConfirmed()
         Ui.Run(Sub()
                    Dim f As Form1 = Ui.MainForm()

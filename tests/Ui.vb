@@ -4,7 +4,8 @@ Imports System.Threading
 ''' <summary>
 ''' The program runs on the main thread, as its Sub Main starts it, and every test runs its steps
 ''' there through Ui.Run. Message and input boxes that a step opens are answered from Ui.Answers
-''' (a button caption, or the text to type); what they said is kept in Ui.Seen.
+''' (a button caption, or the text to type; a file dialog takes its file name); what they said is
+''' kept in Ui.Seen.
 ''' </summary>
 Friend Module Ui
 
@@ -80,6 +81,13 @@ Friend Module Ui
     Private Sub Ticker_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Ticker.Tick
         If SplashShown() Then Exit Sub
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+            Dim fileDialog As FileDialog = If(f.GetType().Name = "DialogForm", TryCast(f.GetType().GetField("owner", flags).GetValue(f), FileDialog), Nothing)
+            If fileDialog IsNot Nothing AndAlso f.Enabled AndAlso Answers.Count > 0 Then
+                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = Answers.Dequeue()
+                ' Later, so that this tick ends and the next one answers the boxes that Save opens.
+                f.BeginInvoke(New MethodInvoker(AddressOf CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick))
+            End If
             Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
             Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
             If Not isMessage AndAlso Not (f.GetType() Is GetType(Form) AndAlso box IsNot Nothing) Then Continue For

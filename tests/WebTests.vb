@@ -71,6 +71,11 @@ Public Class WebTests
                    f.AutoUpdateToolStripMenuItem.PerformClick()
                    Assert.StartsWith("ISBN Check failed: ", Ui.Seen.Last())
                    Assert.Equal("odd", Books.Row(c)("Title"))
+                   ' Shorter than an ISBN-10: the same message.
+                   ModDB.DB_Book_SetISBN(c, "NULL")
+                   Ui.Answers.Enqueue("12345")
+                   f.AutoUpdateToolStripMenuItem.PerformClick()
+                   Assert.StartsWith("ISBN Check failed: ", Ui.Seen.Last())
 
                    Books.SelectBooks(f, d)
                    Ui.Answers.Enqueue("9781234567897")
@@ -91,9 +96,13 @@ Public Class WebTests
                    f.CheckForUpdateToolStripMenuItem.PerformClick()
                    File.WriteAllText(Path.Combine(Data, "version.txt"), "0.0.0.1")
                    f.CheckForUpdateToolStripMenuItem.PerformClick()
-                   Assert.Equal(2, Ui.Seen.Count)
-                   Assert.StartsWith("New version: A new version is available (9999)", Ui.Seen(0))
+                   ' Versions compare part by part: 1.10 is after 1.3.2.0.
+                   File.WriteAllText(Path.Combine(Data, "version.txt"), "1.10")
+                   f.CheckForUpdateToolStripMenuItem.PerformClick()
+                   Assert.Equal(3, Ui.Seen.Count)
+                   Assert.StartsWith("New version: A new version is available (9.9.9.9)", Ui.Seen(0))
                    Assert.StartsWith("Strange ...: You have higher version", Ui.Seen(1))
+                   Assert.StartsWith("New version: A new version is available (1.10.0.0)", Ui.Seen(2))
                End Sub)
     End Sub
 
