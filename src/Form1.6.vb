@@ -581,7 +581,9 @@ Partial Public Class Form1
                 ' Disabling the form blocks input while the copy runs on the UI thread.
                 Enabled = False
                 Try
-                    IO.File.Copy(ModDB.DBFile, fd1.FileName, True)
+                    ' Saved onto its own file, the library stays as it is: a copy onto itself
+                    ' would empty it.
+                    If IO.Path.GetFullPath(fd1.FileName) <> IO.Path.GetFullPath(ModDB.DBFile) Then IO.File.Copy(ModDB.DBFile, fd1.FileName, True)
                     ' After the copy the app switches to the new file, so later edits go there and
                     ' the original stays as it was at copy time.
                     ModDB.DBFile = IO.Path.GetFullPath(fd1.FileName)
@@ -589,7 +591,7 @@ Partial Public Class Form1
                     ' file.
                     ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
                 Catch ex As Exception
-                    ' The library stays on its file, e.g. when that is the file chosen.
+                    ' The library stays on its file, e.g. when the file chosen is locked.
                     MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "Error")
                 End Try
                 Enabled = True

@@ -44,8 +44,9 @@ Partial Public Class Form1
                 End If
 
                 ' A cancelled folder dialog leaves SelectedPath empty, so this book is skipped
-                ' without touching disk or database.
-                If DstDir <> "" And DstDir <> Nothing Then
+                ' without touching disk or database; so is a book already in that folder, whose
+                ' file would otherwise be deleted as the "old file" it is to replace.
+                If DstDir <> "" And DstDir <> Nothing AndAlso Path.GetFullPath(DstFile) <> Path.GetFullPath(currentRow("Filename").ToString) Then
                     'on force le changement de dossier de la webBrowser
                     Try
                         ' The browser is sent to the book's folder and the loop waits until it

@@ -98,6 +98,32 @@ Public Class EditTests
     End Sub
 
     <Fact>
+    Public Sub MoveFileMovesItAndLeavesABookInTheFolderChosen()
+        Ui.Run(Sub()
+                   Dim f As Form1 = Ui.MainForm()
+                   f.DBReload(Ui.NewLibrary())
+                   Dim folder As String = Books.NewFolder()
+                   Dim target As String = Books.NewFolder()
+                   Dim a As Integer = Books.Add(folder, "m.pdf")
+                   Books.Show(f, f.TreeView1.Nodes("newbooks"))
+                   Books.SelectBooks(f, a)
+                   Ui.Answers.Enqueue(target)
+                   f.MoveFileToDirectoryToolStripMenuItem.PerformClick()
+                   Assert.True(File.Exists(Path.Combine(target, "m.pdf")))
+                   Assert.False(File.Exists(Path.Combine(folder, "m.pdf")))
+                   Assert.Equal(Path.Combine(target, "m.pdf"), Path.GetFullPath(CStr(Books.Row(a)("Filename"))))
+                   ' Into the folder it is in, with Yes to a question about replacing it, should one come.
+                   Ui.Seen.Clear()
+                   Ui.Answers.Enqueue(target)
+                   Ui.Answers.Enqueue("Yes")
+                   f.MoveFileToDirectoryToolStripMenuItem.PerformClick()
+                   Ui.Answers.Clear()
+                   Assert.True(File.Exists(Path.Combine(target, "m.pdf")))
+                   Assert.Empty(Ui.Seen)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OpeningABookMarksItReadAndHandsItToTheDesktop()
         Ui.Run(Sub()
                    Dim f As Form1 = Ui.MainForm()

@@ -48,13 +48,12 @@ Public Class StoreTests
                    Assert.Equal(copy, ModDB.DBFile)
                    ModDB.DB_Book_SetTitle(a, "In the copy")
                    Assert.Equal("In the copy", Books.Row(a)("Title"))
-                   ' Onto the library's own file: a message, and the window goes on.
-                   Ui.Seen.Clear()
+                   ' Onto the library's own file: the library stays as it is, and the window goes on.
                    Ui.Answers.Enqueue(copy)
                    Ui.Answers.Enqueue("OK")
                    f.CollectionSaveAsToolStripMenuItem.PerformClick()
                    Assert.Equal(copy, ModDB.DBFile)
-                   Assert.StartsWith("Error: ", Ui.Seen.Last())
+                   Assert.Equal("In the copy", Books.Row(a)("Title"))
                    Assert.True(f.Enabled)
                    Assert.Equal(Cursors.Default, f.Cursor)
                End Sub)

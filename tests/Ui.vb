@@ -4,8 +4,8 @@ Imports System.Threading
 ''' <summary>
 ''' The program runs on the main thread, as its Sub Main starts it, and every test runs its steps
 ''' there through Ui.Run. Message and input boxes that a step opens are answered from Ui.Answers
-''' (a button caption, or the text to type; a file dialog takes its file name); what they said is
-''' kept in Ui.Seen.
+''' (a button caption, or the text to type; a file or folder dialog takes its path); what they
+''' said is kept in Ui.Seen.
 ''' </summary>
 Friend Module Ui
 
@@ -82,11 +82,17 @@ Friend Module Ui
         If SplashShown() Then Exit Sub
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
             Dim flags As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
-            Dim fileDialog As FileDialog = If(f.GetType().Name = "DialogForm", TryCast(f.GetType().GetField("owner", flags).GetValue(f), FileDialog), Nothing)
-            If fileDialog IsNot Nothing AndAlso f.Enabled AndAlso Answers.Count > 0 Then
-                CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(fileDialog), ComboBox).Text = Answers.Dequeue()
-                ' Later, so that this tick ends and the next one answers the boxes that Save opens.
-                f.BeginInvoke(New MethodInvoker(AddressOf CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(fileDialog), Button).PerformClick))
+            Dim dialog As Object = If(f.GetType().Name = "DialogForm", f.GetType().GetField("owner", flags).GetValue(f), Nothing)
+            If (TypeOf dialog Is FileDialog OrElse TypeOf dialog Is FolderBrowserDialog) AndAlso f.Enabled AndAlso Answers.Count > 0 Then
+                Dim button As Reflection.FieldInfo = GetType(FolderBrowserDialog).GetField("okButton", flags)
+                If TypeOf dialog Is FileDialog Then
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", flags).GetValue(dialog), ComboBox).Text = Answers.Dequeue()
+                    button = GetType(FileDialog).GetField("openSaveButton", flags)
+                Else
+                    CType(dialog, FolderBrowserDialog).SelectedPath = Answers.Dequeue()
+                End If
+                ' Later, so that this tick ends and the next one answers the boxes that OK opens.
+                f.BeginInvoke(New MethodInvoker(AddressOf CType(button.GetValue(dialog), Button).PerformClick))
             End If
             Dim box As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
             Dim isMessage As Boolean = f.GetType().Name = "MessageBoxForm"
