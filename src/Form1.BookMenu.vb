@@ -4,9 +4,7 @@ Imports System.IO
 Imports System.Windows.Forms
 Imports System.Math
 Imports System.Drawing
-Imports UnRarDotNet
 Imports ICSharpCode
-Imports myComboBox
 Imports System.Threading.Thread
 
 Partial Public Class Form1

@@ -2,8 +2,6 @@ Imports System.IO
 Imports System.Data.OleDb
 Imports System.Globalization
 Imports System.Runtime.InteropServices
-Imports UnRARNet
-Imports eLIB.ShellContextMenu
 Imports ThumbExtract
 
 

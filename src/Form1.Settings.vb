@@ -13,7 +13,6 @@ Imports System.Threading.Thread
 Imports System.Data.OleDb
 Imports Microsoft.Win32
 Imports ICSharpCode.SharpZipLib.Zip
-Imports ICSharpCode.SharpZipLib.Checksums
 Imports ICSharpCode.SharpZipLib.Core
 
 Partial Public Class Form1

@@ -11,7 +11,6 @@ Imports System.Diagnostics
 Imports System.Security.Cryptography
 
 Imports ICSharpCode.SharpZipLib.Zip
-Imports UnRARNET
 Imports ICSharpCode.SharpZipLib.Core
 
 #End Region
