@@ -584,7 +584,7 @@ ISBN_REFRESH:
             .Sorting = SortOrder.Ascending
             ' The item sorter compares column 0 strings in descending order, whatever the Sorting
             ' property says.
-            .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(0)
+            .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(0)
         End With
         SortByRatingToolStripMenuItem.Checked = True : SortAlphabeticallyToolStripMenuItem.Checked = False
         ' SORT is False after the rating sort and True after the alphabetical sort.
@@ -595,8 +595,7 @@ ISBN_REFRESH:
         With Me.ListView1
             ColumnSort = "String"
             .Sorting = SortOrder.Ascending
-            ' Like every ...DESC sorter in ModSort, this one orders ascending: A..Z.
-            .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(0)
+            .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(0)
         End With
         SortAlphabeticallyToolStripMenuItem.Checked = True : SortByRatingToolStripMenuItem.Checked = False
         SORT = True

@@ -327,51 +327,51 @@ Partial Public Class Form1
             Select Case tStr
                 Case "Size"
                     ColumnSort = "Size"
-                    ' Each click flips SORT. When SORT is True the click sorts descending,
-                    ' otherwise ascending.
+                    ' Each click flips SORT. When SORT is True the click sorts ascending,
+                    ' otherwise descending.
                     If SORT Then
-                        .ListViewItemSorter = New ListViewItemSortSizeDESC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortSizeASC(e.Column)
                         SORT = False
                     Else
-                        .ListViewItemSorter = New ListViewItemSortSizeASC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortSizeDESC(e.Column)
                         SORT = True
                     End If
                 Case "Last Read"
                     ColumnSort = "Last Read"
                     If SORT Then
-                        .ListViewItemSorter = New ListViewItemSortDateDESC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortDateASC(e.Column)
                         SORT = False
                     Else
-                        .ListViewItemSorter = New ListViewItemSortDateASC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortDateDESC(e.Column)
                         SORT = True
                     End If
                 ' "Last Added" uses the same date comparers as "Last Read".
                 Case "Last Added"
                     ColumnSort = "Last Added"
                     If SORT Then
-                        .ListViewItemSorter = New ListViewItemSortDateDESC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortDateASC(e.Column)
                         SORT = False
                     Else
-                        .ListViewItemSorter = New ListViewItemSortDateASC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortDateDESC(e.Column)
                         SORT = True
                     End If
                 Case "Read Count"
                     ColumnSort = "Read Count"
                     If SORT Then
-                        .ListViewItemSorter = New ListViewItemSortIntDESC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortIntASC(e.Column)
                         SORT = False
                     Else
-                        .ListViewItemSorter = New ListViewItemSortIntASC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortIntDESC(e.Column)
                         SORT = True
                     End If
                 Case Else
                     ColumnSort = "String"
                     If SORT Then
-                        .ListViewItemSorter = New ListViewItemSortStringDESC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortStringASC(e.Column)
                         SORT = False
                     Else
 
-                        .ListViewItemSorter = New ListViewItemSortStringASC(e.Column)
+                        .ListViewItemSorter = New ListViewItemSortStringDESC(e.Column)
                         SORT = True
                     End If
             End Select

@@ -355,9 +355,9 @@ SETDETAILMODE:
                 .Columns.Add("Filename", "Filename", 100, HorizontalAlignment.Left, 2)
                 Dim ch As ColumnHeader = .Columns.Add("Last Added", "Last Added", 100, HorizontalAlignment.Left, 2)
                 If c_Size Then .Columns.Add("Size", "Size", 100, HorizontalAlignment.Left, 2)
-                ' New books start sorted by date ascending on the Last Added column. SORT True
+                ' New books start sorted by date descending on the Last Added column. SORT True
                 ' makes a later collection load order titles descending.
-                .ListViewItemSorter = New ModSort.ListViewItemSortDateASC(ch.Index)
+                .ListViewItemSorter = New ModSort.ListViewItemSortDateDESC(ch.Index)
                 SORT = True
                 ColumnSort = "Last Added"
             Else
@@ -373,42 +373,42 @@ SETDETAILMODE:
                 If c_Ext Then .Columns.Add("Ext", "Ext", 100, HorizontalAlignment.Left, 2)  '9
                 If c_Rating Then .Columns.Add("Rating", "Rating", 100, HorizontalAlignment.Left, 2) '10
                 If c_Filename Then .Columns.Add("Filename", "Filename", 100, HorizontalAlignment.Left, 2) '11
-                ' If the remembered sort column is no longer shown, fall back to a descending
+                ' If the remembered sort column is no longer shown, fall back to an ascending
                 ' string sort on Filename, or on column 0 when Filename is hidden. "Last Added"
                 ' always falls back, because that column exists only in the new-books layout.
                 Select Case ColumnSort
                     Case "Last Read"
                         If c_LastRead = False Then
                             If c_Filename Then
-                                .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns("Filename").Index)
+                                .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns("Filename").Index)
                                 ColumnSort = "String"
                                 ' SORT False makes LoadBooksDetail order collection titles
                                 ' ascending.
                                 SORT = False
                             Else
-                                .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns(0).Index)
+                                .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns(0).Index)
                                 ColumnSort = "String"
                                 SORT = False
                             End If
                         End If
                     Case "Last Added"
                         If c_Filename Then
-                            .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns("Filename").Index)
+                            .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns("Filename").Index)
                             ColumnSort = "String"
                             SORT = False
                         Else
-                            .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns(0).Index)
+                            .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns(0).Index)
                             ColumnSort = "String"
                             SORT = False
                         End If
                     Case "Size"
                         If c_Size = False Then
                             If c_Filename Then
-                                .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns("Filename").Index)
+                                .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns("Filename").Index)
                                 ColumnSort = "String"
                                 SORT = False
                             Else
-                                .ListViewItemSorter = New ModSort.ListViewItemSortStringDESC(ListView1.Columns(0).Index)
+                                .ListViewItemSorter = New ModSort.ListViewItemSortStringASC(ListView1.Columns(0).Index)
                                 ColumnSort = "String"
                                 SORT = False
                             End If

@@ -60,7 +60,7 @@ Module ModSort
     ''' <summary>
     ''' x comes first when its column text sorts lower, so this yields ascending text order.
     ''' </summary>
-    Public Class ListViewItemSortStringDESC
+    Public Class ListViewItemSortStringASC
         Implements IComparer
 
         Private col As Integer
@@ -88,7 +88,7 @@ Module ModSort
         End Function
     End Class
 
-    Public Class ListViewItemSortStringASC
+    Public Class ListViewItemSortStringDESC
         Implements IComparer
 
         Private col As Integer
@@ -118,7 +118,7 @@ Module ModSort
     ''' Orders rows by ascending date. There is no Try, so a cell that cannot be parsed throws out
     ''' of the sort.
     ''' </summary>
-    Public Class ListViewItemSortDateDESC
+    Public Class ListViewItemSortDateASC
         Implements IComparer
 
         Private col As Integer
@@ -152,7 +152,7 @@ Module ModSort
         End Function
     End Class
 
-    Public Class ListViewItemSortDateASC
+    Public Class ListViewItemSortDateDESC
         Implements IComparer
 
         Private col As Integer
@@ -187,7 +187,7 @@ Module ModSort
     ''' Orders rows by ascending size in kilobytes. Any parse failure in GetKBFromFormattedSize
     ''' throws out of the sort.
     ''' </summary>
-    Public Class ListViewItemSortSizeDESC
+    Public Class ListViewItemSortSizeASC
         Implements IComparer
 
         Private col As Integer
@@ -208,7 +208,7 @@ Module ModSort
         End Function
     End Class
 
-    Public Class ListViewItemSortSizeASC
+    Public Class ListViewItemSortSizeDESC
         Implements IComparer
 
         Private col As Integer
@@ -235,7 +235,7 @@ Module ModSort
     ''' Orders rows by ascending integer value. Text that is not a number, or a missing column,
     ''' compares as equal.
     ''' </summary>
-    Public Class ListViewItemSortIntDESC
+    Public Class ListViewItemSortIntASC
         Implements IComparer
 
         Private col As Integer
@@ -260,7 +260,7 @@ Module ModSort
     End Class
 
 
-    Public Class ListViewItemSortIntASC
+    Public Class ListViewItemSortIntDESC
         Implements IComparer
 
         Private col As Integer
