@@ -101,7 +101,7 @@ Partial Public Class Form1
                         End If
                     Catch ex As Exception
                         ' The file stays where it was.
-                        MsgBox(ex.Message.ToString)
+                        MsgBox(ex.Message)
                     End Try
                 End If
             Next
@@ -170,7 +170,7 @@ Partial Public Class Form1
 
                         Catch ex As Exception
                             ' The file keeps its old name.
-                            MsgBox(ex.Message.ToString)
+                            MsgBox(ex.Message)
                         End Try
                     End If
                 Else

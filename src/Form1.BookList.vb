@@ -67,7 +67,7 @@ Partial Public Class Form1
         Catch ex As Exception
             ' The items not made are left out, and the user is told why.
             ListArray = Array.FindAll(ListArray, Function(Item) Item IsNot Nothing)
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         Finally
 
             ListView1.BeginUpdate()
@@ -592,7 +592,7 @@ Partial Public Class Form1
                     ModDB.myConnString = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & ModDB.DBFile
                 Catch ex As Exception
                     ' The library stays on its file, e.g. when the file chosen is locked.
-                    MsgBox(ex.Message.ToString, MsgBoxStyle.Critical, "Error")
+                    MsgBox(ex.Message, MsgBoxStyle.Critical, "Error")
                 End Try
                 Enabled = True
                 Cursor = Cursors.Default

@@ -538,7 +538,7 @@ SETDETAILMODE:
         Catch ex As Exception
             ' The row that failed and those after it are left out, and the user is told why.
             ReDim Preserve lstitem(i - 1)
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             Me.Cursor = Cursors.Default
         Finally
             ' Runs even after an error, so whatever rows were built are still shown, coloured and

@@ -238,7 +238,7 @@ Partial Public Class Form1
       End If
     Catch ex As Exception
       ' The check stopped at this book.
-      MsgBox(ex.Message.ToString)
+      MsgBox(ex.Message)
     Finally
       ' Selecting the first node and then the old one makes the tree see a real selection change
       ' so the list reloads without the removed books; setting the same node again would not count

@@ -251,7 +251,7 @@ Partial Public Class Form1
         ' leaves Me.Enabled untouched.
         Try : oConn.Fill(OTable) ' Fill With the rows of data, Provided from the Query
         Catch ex As Exception
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
             Me.Cursor = Cursors.Default
             Exit Sub
         Finally
@@ -346,7 +346,7 @@ Partial Public Class Form1
             Next 'Fill grid
         Catch ex As Exception
             ReDim Preserve Res(Counter - 1)
-            MsgBox(ex.Message.ToString)
+            MsgBox(ex.Message)
         Finally
             'Add items to the listview.
             ListView1.BeginUpdate()

@@ -199,49 +199,49 @@ Partial Public Class Form1
         Try
             sW = ReadSmallWThumbValue()
         Catch ex As Exception
-            sW = CType(72, Decimal)
+            sW = 72
         End Try
 
         Try
             sH = ReadSmallHThumbValue()
         Catch ex As Exception
-            sH = CType(96, Decimal)
+            sH = 96
         End Try
 
         Try
             mW = ReadMediumWThumbValue()
         Catch ex As Exception
-            mW = CType(96, Decimal)
+            mW = 96
         End Try
 
         Try
             mH = ReadMediumHThumbValue()
         Catch ex As Exception
-            mH = CType(128, Decimal)
+            mH = 128
         End Try
 
         Try
             bW = ReadBigWThumbValue()
         Catch ex As Exception
-            bW = CType(128, Decimal)
+            bW = 128
         End Try
 
         Try
             bH = ReadBigHThumbValue()
         Catch ex As Exception
-            bH = CType(171, Decimal)
+            bH = 171
         End Try
 
         Try
             hW = ReadHugeWThumbValue()
         Catch ex As Exception
-            hW = CType(128, Decimal)
+            hW = 128
         End Try
 
         Try
             hH = ReadHugeHThumbValue()
         Catch ex As Exception
-            hH = CType(171, Decimal)
+            hH = 171
         End Try
 
     End Sub
@@ -391,7 +391,7 @@ Partial Public Class Form1
     ''' only if this throws.
     ''' </summary>
     Public Shared Function ReadSmallWThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(72, Decimal)
+        Dim temp1 As Decimal = 72
 
         Dim temp2 As String = ""
         Try
@@ -407,7 +407,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadSmallHThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(96, Decimal)
+        Dim temp1 As Decimal = 96
 
         Dim temp2 As String = ""
         Try
@@ -420,7 +420,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadMediumWThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(96, Decimal)
+        Dim temp1 As Decimal = 96
 
         Dim temp2 As String = ""
         Try
@@ -433,7 +433,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadMediumHThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(128, Decimal)
+        Dim temp1 As Decimal = 128
 
         Dim temp2 As String = ""
         Try
@@ -446,7 +446,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadBigWThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(128, Decimal)
+        Dim temp1 As Decimal = 128
 
         Dim temp2 As String = ""
         Try
@@ -459,7 +459,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadBigHThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(171, Decimal)
+        Dim temp1 As Decimal = 171
 
         Dim temp2 As String = ""
         Try
@@ -472,7 +472,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadHugeWThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(171, Decimal)
+        Dim temp1 As Decimal = 171
 
         Dim temp2 As String = ""
         Try
@@ -485,7 +485,7 @@ Partial Public Class Form1
     End Function
 
     Public Shared Function ReadHugeHThumbValue() As Decimal
-        Dim temp1 As Decimal = CType(228, Decimal)
+        Dim temp1 As Decimal = 228
 
         Dim temp2 As String = ""
         Try

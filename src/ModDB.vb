@@ -22,10 +22,10 @@ Module ModDB
             cmdUpdateChanges.ExecuteNonQuery()
 
         Catch ex As Exception
-            Console.WriteLine("Error while running SQL (" & Query & ") : " & ex.Message.ToString(CultureInfo.CurrentCulture))
+            Console.WriteLine("Error while running SQL (" & Query & ") : " & ex.Message)
             ' This matches on the provider's message text and on the query mentioning ISBN. Any
             ' other failure is only logged to the console.
-            If ex.Message.ToString.Contains("The field is too small") And Query.Contains("ISBN") Then
+            If ex.Message.Contains("The field is too small") And Query.Contains("ISBN") Then
                 'The ISBN could be longer than 10 chars
                 IncreaseISBNFieldSize(17)
                 ' The retry reuses the command whose connection is still open, because Finally has
@@ -649,7 +649,7 @@ Module ModDB
         Dim sstat As Long
         mFilename = New FileInfo(DBFile)
 
-        beforeStat = CLng(mFilename.Length)
+        beforeStat = mFilename.Length
         Try
             Dim src As String
             src = DBFile
@@ -674,7 +674,7 @@ Module ModDB
 
         End Try
         mFilename = My.Computer.FileSystem.GetFileInfo(DBFile)
-        afterStat = CLng(mFilename.Length)
+        afterStat = mFilename.Length
         ' Percentage saved, rounded. Example: 2,000,000 bytes before and 1,500,000 after gives 100
         ' - (0.00005 * 1,500,000) = 25.
         sstat = CLng(100 - ((100 / beforeStat) * afterStat))

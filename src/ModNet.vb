@@ -71,7 +71,7 @@ Module ModNet
             ' enable to check for file to be deleted
             My.Application.DoEvents()
         Catch ex As Exception
-            MsgBox(ex.Message.ToString & vbCrLf & vbCrLf & "INFO : You can desactivate automatic version check in menu:" & vbCrLf & "-> Tools -> Preferences -> Updates", MsgBoxStyle.Critical, "Connection error")
+            MsgBox(ex.Message & vbCrLf & vbCrLf & "INFO : You can desactivate automatic version check in menu:" & vbCrLf & "-> Tools -> Preferences -> Updates", MsgBoxStyle.Critical, "Connection error")
         End Try
 
         ' Verify version file :

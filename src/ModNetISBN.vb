@@ -160,7 +160,7 @@ Module ModNetISBN
         Catch e As Exception
             ' Any failure is shown to the user and returned as an empty path, which callers test
             ' with File.Exists.
-            MsgBox(e.Message.ToString)
+            MsgBox(e.Message)
             eFp = ""
         End Try
 

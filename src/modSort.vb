@@ -133,8 +133,8 @@ Module ModSort
             Dim stemp1 As String
             Dim stemp2 As String
 
-            stemp2 = CStr(CType(y, ListViewItem).SubItems.Item(col).Text)
-            stemp1 = CStr(CType(x, ListViewItem).SubItems.Item(col).Text)
+            stemp2 = CType(y, ListViewItem).SubItems.Item(col).Text
+            stemp1 = CType(x, ListViewItem).SubItems.Item(col).Text
 
             ' Empty cells get a fixed 1900 date, so they sort with the oldest entries. Day and
             ' month are both 10, so the string parses the same under day-first and month-first
@@ -167,8 +167,8 @@ Module ModSort
             Dim stemp1 As String
             Dim stemp2 As String
 
-            stemp2 = CStr(CType(y, ListViewItem).SubItems.Item(col).Text)
-            stemp1 = CStr(CType(x, ListViewItem).SubItems.Item(col).Text)
+            stemp2 = CType(y, ListViewItem).SubItems.Item(col).Text
+            stemp1 = CType(x, ListViewItem).SubItems.Item(col).Text
 
             If stemp2 = "" Then
                 stemp2 = "10/10/1900 00:00:00"
@@ -201,8 +201,8 @@ Module ModSort
             Dim s1 As Integer
             Dim returnval As Integer
 
-            s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text.ToString(CultureInfo.CurrentCulture))
-            s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text.ToString(CultureInfo.CurrentCulture))
+            s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text)
+            s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text)
             returnval = s1 - s2
             Return returnval
         End Function
@@ -222,8 +222,8 @@ Module ModSort
             Dim s1 As Integer
             Dim returnval As Integer
 
-            s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text.ToString(CultureInfo.CurrentCulture))
-            s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text.ToString(CultureInfo.CurrentCulture))
+            s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text)
+            s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text)
             ' Swapping the operands gives descending size order.
             returnval = s2 - s1
             Return returnval
