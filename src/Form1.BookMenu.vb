@@ -227,7 +227,6 @@ Partial Public Class Form1
         Dim CurrentLoadedBookId As Integer
         If ABookIsSelected() Then
             Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
-            Dim Nd As TreeNode = TreeView1.SelectedNode
             Try
                 'modify the title accordingly to the filename
                 Dim LV As ListViewItem

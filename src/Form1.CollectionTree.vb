@@ -12,46 +12,45 @@ Partial Public Class Form1
 #Region "Registry"
     Sub WriteRegValues()
         'Write Last used values to registry
-        Dim p As Boolean
         ' An exception silently skips the remaining writes, and those keys keep their older
         ' values.
         Try
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", SplitContainer1.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split2", SplitContainer2.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", SplitContainer1.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split2", SplitContainer2.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
             ' SplitContainer4's position is stored under "Split3", so the reading code must use
             ' that key.
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split3", SplitContainer4.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split3", SplitContainer4.SplitterDistance.ToString(System.Globalization.CultureInfo.CurrentCulture))
 
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColTitle", TitleToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColSize", SizeToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColReadCount", ReadCountToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColLastRead", LastReadToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColExt", ExtensionToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColRating", RatingToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColFilename", FilenameToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColISBN", ISBNToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColYear", YearToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColAuthor", AuthorToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColPublisher", PublisherToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColTitle", TitleToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColSize", SizeToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColReadCount", ReadCountToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColLastRead", LastReadToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColExt", ExtensionToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColRating", RatingToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColFilename", FilenameToolStripMenuItem1.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColISBN", ISBNToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColYear", YearToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColAuthor", AuthorToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColPublisher", PublisherToolStripMenuItem.Checked.ToString(System.Globalization.CultureInfo.CurrentCulture))
 
-            p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "LastFile", ModDB.DBFile)
+            ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "LastFile", ModDB.DBFile)
             ' Only Details and LargeIcon are saved; any other view leaves the previous Lastview
             ' value.
             Select Case ListView1.View
                 Case View.Details
-                    p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", "DETAILS")
+                    ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", "DETAILS")
                 Case View.LargeIcon
-                    p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", "THUMB")
+                    ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", "THUMB")
             End Select
             If SmallToolStripMenuItem.Checked = True Then
-                p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "SMALL")
+                ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "SMALL")
             ElseIf MediumToolStripMenuItem.Checked = True Then
-                p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "MEDIUM")
+                ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "MEDIUM")
             ElseIf BigToolStripMenuItem.Checked = True Then
-                p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "BIG")
+                ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "BIG")
             Else
                 ' HUGE is stored whenever none of the three sizes is checked.
-                p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "HUGE")
+                ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", "HUGE")
             End If
         Catch ex As Exception
 
@@ -60,21 +59,19 @@ Partial Public Class Form1
 
     Sub WriteProxySettings()
         'Write Last used values to registry
-        Dim p As Boolean
-        ' No Try here, so a registry failure reaches the caller; the results in p are never
+        ' No Try here, so a registry failure reaches the caller; the results are never
         ' checked.
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseProxy", ModNet.UseProxy)
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyAddress", ModNet.ProxyAddress)
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPort", ModNet.ProxyPort)
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyUser", ModNet.ProxyUser)
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyDomain", ModNet.ProxyDomain)
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPass", ModNet.ProxyPass)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseProxy", ModNet.UseProxy)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyAddress", ModNet.ProxyAddress)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPort", ModNet.ProxyPort)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyUser", ModNet.ProxyUser)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyDomain", ModNet.ProxyDomain)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPass", ModNet.ProxyPass)
     End Sub
 
     Sub WriteUseInternalViewer()
         'Write Last used values to registry
-        Dim p As Boolean
-        p = ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseInternalViewer", vUseInternalViewer)
+        ModRegistry.WriteToRegistry(Microsoft.Win32.RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseInternalViewer", vUseInternalViewer)
     End Sub
 #End Region
 

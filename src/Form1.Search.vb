@@ -237,7 +237,6 @@ Partial Public Class Form1
         If Query = "" Then Exit Sub
         Dim oConn As OleDbDataAdapter
         Dim OTable As DataTable
-        Dim ORow As DataRow
         'Reset Cursor.
         Me.Cursor = Cursors.WaitCursor
 

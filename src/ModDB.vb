@@ -54,7 +54,6 @@ Module ModDB
     ''' </summary>
     Public Function GetBookRowbyID(ByVal ID As Integer) As DataRow
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT Book.*, Author.Name FROM Book" & _
          " LEFT JOIN Author ON Book.BookId = Author.BookId " & _
          "WHERE (((Book.BookId)=" & ID & "))"
@@ -74,7 +73,6 @@ Module ModDB
     ''' </summary>
     Public Function GetBookIdFromFilename(ByVal FileName As String) As Integer
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT BookId FROM Book" & _
          " WHERE Filename = '" & FileName.Replace("'", "''") & "';"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
@@ -93,7 +91,6 @@ Module ModDB
     ''' </summary>
     Public Function GetCollectionIDbyName(ByVal Name As String) As Integer
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT CollectionId FROM Collection" & _
          " WHERE Name = '" & Name.Replace("'", "''") & "';"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
@@ -109,7 +106,6 @@ Module ModDB
 
 #Region "DB Book - update methods"
     Public Sub MarkAsRead(ByVal BookId As Integer, ByVal ReadCount As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' The caller passes the current count, which is stored plus one. For example, 3 is stored
         ' as 4. LastRead is written as text in the current culture's date format.
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET LastRead = '" & DateTime.Now.ToString(CultureInfo.CurrentCulture) & "', ReadCount = " & (ReadCount + 1).ToString(CultureInfo.CurrentCulture) & " WHERE BookId = " & BookId & ";"
@@ -117,13 +113,11 @@ Module ModDB
     End Sub
 
     Public Sub DB_Book_SetRating(ByVal BookId As Integer, ByVal Rating As Byte)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET Rating = '" & Rating.ToString(CultureInfo.CurrentCulture) & "' WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_Book_SetActive(ByVal BookId As Integer, ByVal Value As Boolean)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' Boolean.ToString gives "True" or "False", which Jet SQL reads as boolean literals.
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET Active = " & Value.ToString(CultureInfo.CurrentCulture) & " WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
@@ -165,13 +159,11 @@ Module ModDB
     End Sub
 
     Public Sub DB_Book_SetTitle(ByVal BookId As Integer, ByVal Title As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET Title = '" & Title.Replace("'", "''") & "' WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_Book_SetISBN(ByVal BookId As Integer, ByVal ISBN As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String
         ' The text "NULL" means clear. An empty string is stored rather than a database null.
         If ISBN = "NULL" Then
@@ -185,7 +177,6 @@ Module ModDB
     End Sub
 
     Public Sub DB_Book_SetYear(ByVal BookId As Integer, ByVal Year As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' "NULL" passes through and is spliced in unquoted as the SQL keyword, so Year becomes
         ' null. Any other non-numeric text is silently ignored.
         If Year <> "NULL" AndAlso Not IsNumeric(Year) Then
@@ -196,7 +187,6 @@ Module ModDB
     End Sub
 
     Public Sub DB_Book_SetPublisher(ByVal BookId As Integer, ByVal Publisher As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String
         If Publisher = "NULL" Then
             sSQL = "UPDATE(" & "Book" & ") SET [Publisher] = '" & "" & "' WHERE BookId = " & BookId & ";"
@@ -209,7 +199,6 @@ Module ModDB
 
     Private Function BookHasAuthor(ByVal BookId As Integer, ByVal Author As String) As Boolean
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT * FROM Author WHERE BookId = " & BookId
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -266,19 +255,16 @@ Module ModDB
     End Sub
 
     Public Sub DB_Book_SetSize(ByVal BookId As Integer, ByVal Size As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET [Size] = " & Size & " WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_Book_SetFilename(ByVal BookId As Integer, ByVal Filename As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET Filename = '" & Filename.Replace("'", "''") & "' WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_Book_SetComment(ByVal BookId As Integer, ByVal Comment As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Book" & ") SET Blurb = '" & Comment.Replace("'", "''") & "' WHERE BookId = " & BookId & ";"
         RunSQL(sSQL)
     End Sub
@@ -286,13 +272,11 @@ Module ModDB
 
 #Region "DB Collection - update methods"
     Public Sub DB_Collection_SetName(ByVal CollectionId As Integer, ByVal Name As String)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Collection" & ") SET [Name] = '" & Name.Replace("'", "''") & "' WHERE CollectionId = " & CollectionId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_Collection_SetChildOf(ByVal CollectionId As Integer, ByVal ParentID As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' A child's Order is its parent's Order plus one. For example, parent Order 2 gives the
         ' child 3. An unknown ParentID reads as 0, giving 1.
         Dim CollectionOrder As Integer = DB_CollectionGetOrder(ParentID) + 1
@@ -301,7 +285,6 @@ Module ModDB
     End Sub
 
     Public Sub DB_CollectionSetOrder(ByVal CollectionId As Integer, ByVal Order As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "UPDATE(" & "Collection" & ") SET [Order] = " & Order & " WHERE CollectionId = " & CollectionId & ";"
         RunSQL(sSQL)
     End Sub
@@ -324,14 +307,12 @@ Module ModDB
     End Sub
 
     Public Sub DB_RemoveBookFromCollection(ByVal BookId As Integer, ByVal CollectionId As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' Only the link row is removed; the book and the collection both remain.
         Dim sSQL As String = "DELETE FROM " & "Collection_Book" & " WHERE BookId = " & BookId & " AND CollectionId = " & CollectionId & ";"
         RunSQL(sSQL)
     End Sub
 
     Public Sub DB_RemoveCollection(ByVal CollectionId As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "DELETE FROM " & "Collection" & " WHERE CollectionId = " & CollectionId & ";"
         RunSQL(sSQL)
         ' Direct children of the removed collection become top level (ChildOf 0, Order 0). Deeper
@@ -344,7 +325,6 @@ Module ModDB
     End Sub
 
     Public Sub DB_RemoveBookFromAllCollections(ByVal BookID As Integer)
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         Dim sSQL As String = "DELETE FROM " & "Collection_Book" & " WHERE BookId = " & BookID & ";"
         RunSQL(sSQL)
     End Sub
@@ -372,7 +352,6 @@ Module ModDB
     ''' </summary>
     Public Function DB_CollectionGetOrder(ByVal CollectionID As Integer) As Integer
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT [Order] FROM Collection WHERE CollectionId = " & CollectionID & ";"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -422,7 +401,6 @@ Module ModDB
     End Sub
 
     Public Function DB_AddBook(ByVal Title As String, ByVal Filename As String, ByVal Size As Integer) As Boolean
-        Dim BookID As Integer = -1
         Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' Parameters bind by position, so the Add order below must match the column list. The new
         ' BookId is not returned, and failure only shows as False.
@@ -515,7 +493,6 @@ Module ModDB
     ''' </summary>
     Public Function DB_Book_IsActive(ByVal BookID As Integer) As Boolean
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT Active FROM Book WHERE BookId = " & BookID & ";"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -541,7 +518,6 @@ Module ModDB
     ''' </summary>
     Public Function FileExistsInLibrary(ByVal vFilename As String) As Boolean
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT BookId FROM Book WHERE Filename = '" & vFilename.Replace("'", "''") & "';"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -563,7 +539,6 @@ Module ModDB
     ''' </summary>
     Public Function IsAlreadyInCollection(ByVal BookId As Integer, ByVal CollectionId As Integer) As Boolean
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT BookId FROM Collection_Book WHERE CollectionId = " & CollectionId & " AND BookId = " & BookId & ";"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -586,7 +561,6 @@ Module ModDB
     ''' </summary>
     Public Function GetCollectionsBookIsBelongingTo(ByVal BookId As Integer) As String
         Dim siSQL As String
-        siSQL = ""
         siSQL = "SELECT Collection.Name FROM Collection INNER JOIN Collection_Book ON Collection.CollectionId = Collection_Book.CollectionId WHERE (((Collection_Book.BookId)=" & BookId.ToString(CultureInfo.CurrentCulture) & "));"
         Dim da As New OleDbDataAdapter(siSQL, myConnString)
         Dim dt As New DataTable
@@ -631,7 +605,6 @@ Module ModDB
 
     Public Function CompressDB() As Long
         'delete all the books that aren't active
-        Dim connToHOPE As OleDbConnection = New OleDbConnection(myConnString)
         ' Links to inactive books are removed first. The subquery needs the inactive Book rows to
         ' still exist so it can find their ids.
         Dim sSQL As String = "DELETE FROM Collection_Book WHERE BookId IN (SELECT BookId FROM Book WHERE [Active] = False);"

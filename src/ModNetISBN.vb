@@ -380,7 +380,6 @@ Module ModNetISBN
             Dim Tmp_Title As String = ""
             Dim Tmp_Year As String = ""
             Dim Tmp_CoverURL As String = ""
-            Dim Tmp_sCover As String = ""
             Dim bmpTMPcover As Image = Nothing
 
             ' File number 1 is also used by ExtractCommentAmazonISBN, so the two readers must
