@@ -24,52 +24,52 @@ Partial Public Class Form1
     ''' it in that same block.
     ''' </summary>
     Public Sub ReadRegValues()
-        Dim Split1, Split2, Split3, Lastview, fullpath As String
+        Dim Split1, Split2, Split3, Lastview, ErrInfo As String
 
-        fullpath = ""
-        Split1 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", fullpath)
-        ' A missing value is detected by fullpath being set to this exact text. Only a missing
+        ErrInfo = ""
+        Split1 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split1", ErrInfo)
+        ' A missing value is detected by ErrInfo being set to this exact text. Only a missing
         ' Split1 marks the first run; the other missing values only pick defaults.
-        If fullpath = "No value found for requested registry key" Then
+        If ErrInfo = "No value found for requested registry key" Then
             FirstRun = True
             Split1 = "200"
         End If
-        Split2 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split2", fullpath)
-        If fullpath = "No value found for requested registry key" Then
+        Split2 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split2", ErrInfo)
+        If ErrInfo = "No value found for requested registry key" Then
             Split2 = "661"
         End If
-        Split3 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split3", fullpath)
-        If fullpath = "No value found for requested registry key" Then
+        Split3 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Split3", ErrInfo)
+        If ErrInfo = "No value found for requested registry key" Then
             Split3 = "755"
         End If
 
-        Lastview = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", fullpath)
-        If fullpath = "No value found for requested registry key" Then
+        Lastview = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Lastview", ErrInfo)
+        If ErrInfo = "No value found for requested registry key" Then
             Lastview = "THUMB"
         End If
 
         Dim Thumbsize As String
-        Thumbsize = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", fullpath)
-        If fullpath = "No value found for requested registry key" Then
+        Thumbsize = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ThumbSize", ErrInfo)
+        If ErrInfo = "No value found for requested registry key" Then
             Thumbsize = "MEDIUM"
         End If
 
-        LastFile = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "LastFile", fullpath)
+        LastFile = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "LastFile", ErrInfo)
 
         Try
             ' CBool takes "True", "False" or a number. Any other text throws, which sends all
             ' eleven columns to the Catch below.
-            c_Title = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColTitle", fullpath))
-            c_Size = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColSize", fullpath))
-            c_ReadCount = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColReadCount", fullpath))
-            c_LastRead = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColLastRead", fullpath))
-            c_Ext = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColExt", fullpath))
-            c_Rating = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColRating", fullpath))
-            c_Filename = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColFilename", fullpath))
-            c_ISBN = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColISBN", fullpath))
-            c_Year = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColYear", fullpath))
-            c_Author = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColAuthor", fullpath))
-            c_Publisher = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColPublisher", fullpath))
+            c_Title = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColTitle", ErrInfo))
+            c_Size = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColSize", ErrInfo))
+            c_ReadCount = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColReadCount", ErrInfo))
+            c_LastRead = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColLastRead", ErrInfo))
+            c_Ext = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColExt", ErrInfo))
+            c_Rating = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColRating", ErrInfo))
+            c_Filename = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColFilename", ErrInfo))
+            c_ISBN = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColISBN", ErrInfo))
+            c_Year = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColYear", ErrInfo))
+            c_Author = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColAuthor", ErrInfo))
+            c_Publisher = CBool(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ColPublisher", ErrInfo))
 
             TitleToolStripMenuItem1.Checked = c_Title
             SizeToolStripMenuItem.Checked = c_Size
@@ -146,7 +146,7 @@ Partial Public Class Form1
 
         Dim Internalviewer As String
         Try
-            Internalviewer = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseInternalViewer", fullpath)
+            Internalviewer = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseInternalViewer", ErrInfo)
             If Internalviewer = "No value found for requested registry key" Then
                 vUseInternalViewer = True
             Else
@@ -161,18 +161,17 @@ Partial Public Class Form1
         ' All proxy settings share one Try. A UseProxy or ProxyPort value that does not convert
         ' skips every proxy setting read after it.
         Try
-            useproxy = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseProxy", fullpath)
+            useproxy = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "UseProxy", ErrInfo)
             If useproxy = "No value found for requested registry key" Then
                 ModNet.UseProxy = False
             Else
                 ModNet.UseProxy = CType(useproxy, Boolean)
             End If
 
-            ModNet.ProxyAddress = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyAddress", fullpath)
+            ModNet.ProxyAddress = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyAddress", ErrInfo)
             If ModNet.ProxyAddress = "No value found for requested registry key" Then ModNet.ProxyAddress = ""
 
-            useproxy = ""
-            useproxy = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPort", fullpath)
+            useproxy = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPort", ErrInfo)
             If useproxy = "No value found for requested registry key" Then
                 ' With no stored port, 80 is used.
                 ModNet.ProxyPort = 80
@@ -180,11 +179,11 @@ Partial Public Class Form1
                 ModNet.ProxyPort = CType(useproxy, Integer)
             End If
 
-            ModNet.ProxyUser = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyUser", fullpath)
+            ModNet.ProxyUser = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyUser", ErrInfo)
             If ModNet.ProxyUser = "No value found for requested registry key" Then ModNet.ProxyUser = ""
-            ModNet.ProxyDomain = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyDomain", fullpath)
+            ModNet.ProxyDomain = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyDomain", ErrInfo)
             If ModNet.ProxyDomain = "No value found for requested registry key" Then ModNet.ProxyDomain = ""
-            ModNet.ProxyPass = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPass", fullpath)
+            ModNet.ProxyPass = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "ProxyPass", ErrInfo)
             If ModNet.ProxyPass = "No value found for requested registry key" Then ModNet.ProxyPass = ""
 
         Catch ex As Exception
@@ -250,30 +249,30 @@ Partial Public Class Form1
     ''' read throws.
     ''' </summary>
     Public Shared Function ReadPathsValues(ByVal PathNumber As String) As String
-        Dim temp1 As String = ""
+        Dim Value As String = ""
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
 
         Try
-            temp1 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path" & PathNumber, temp2)
+            Value = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path" & PathNumber, ErrInfo)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
     Public Shared Function ReadBG() As String
-        Dim temp1 As String = ""
+        Dim Value As String = ""
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BG", temp2)
+            Value = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BG", ErrInfo)
         Catch ex As Exception
 
-            temp1 = ""
+            Value = ""
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     ''' <summary>
@@ -281,19 +280,19 @@ Partial Public Class Form1
     ''' which matches the two values WriteBG stores.
     ''' </summary>
     Public Shared Function ReadColorFont() As Color
-        Dim temp1 As String = ""
+        Dim Value As String = ""
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Dim FC As Color = Color.Black
 
         Try
-            temp1 = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGColorFont", temp2)
+            Value = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGColorFont", ErrInfo)
 
         Catch ex As Exception
 
         End Try
 
-        If temp1 = "White" Then
+        If Value = "White" Then
             FC = Color.White
         Else
             FC = Color.Black
@@ -307,11 +306,10 @@ Partial Public Class Form1
     ''' not when the value is merely missing.
     ''' </summary>
     Public Shared Function ReadBGTiled() As String
-        Dim temp1 As String = ""
+        Dim ErrInfo As String = ""
 
-        Dim temp2 As String = "YES"
         Try
-            BgTiled = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGTiled", temp1)
+            BgTiled = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGTiled", ErrInfo)
         Catch ex As Exception
             BgTiled = "YES"
         End Try
@@ -322,10 +320,10 @@ Partial Public Class Form1
     ''' Also updates vCheckVersion. "YES" is the fallback only when the read throws.
     ''' </summary>
     Public Function ReadCheckVersion() As String
-        Dim temp1 As String = ""
+        Dim ErrInfo As String = ""
         Try
 
-            vCheckVersion = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", temp1)
+            vCheckVersion = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", ErrInfo)
         Catch ex As Exception
             vCheckVersion = "YES"
         End Try
@@ -336,16 +334,13 @@ Partial Public Class Form1
     ''' vCheckVersion changes only if the registry write does not throw.
     ''' </summary>
     Public Sub WriteCheckVersion(ByVal YesorNo As Boolean)
-        Dim temp1 As Boolean = True
-
-        Dim temp2 As String = ""
         Try
             If YesorNo Then
 
-                temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "YES")
+                ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "YES")
                 vCheckVersion = "YES"
             Else
-                temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "NO")
+                ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "CheckVersion", "NO")
                 vCheckVersion = "NO"
             End If
         Catch ex As Exception
@@ -360,26 +355,23 @@ Partial Public Class Form1
     Public Sub WriteBG(ByVal BackGroundPath As String, ByVal Tiled As Boolean, ByVal vColor As Color)
         CustomBG = BackGroundPath
         ColorFont = vColor
-        Dim temp1 As Boolean = True
-
-        Dim temp2 As String = ""
-        Dim temp3 As String = "YES"
-        If Tiled = False Then temp3 = "NO"
-        BgTiled = temp3
+        Dim TiledText As String = "YES"
+        If Tiled = False Then TiledText = "NO"
+        BgTiled = TiledText
         Try
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BG", BackGroundPath)
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGTiled", temp3)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BG", BackGroundPath)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGTiled", TiledText)
 
-            Dim AA As String = "Black"
+            Dim FontColorName As String = "Black"
             ' Color equality also compares known-colour identity. A white built with
             ' Color.FromArgb is therefore not equal to Color.White and is saved as "Black".
             If vColor = Color.White Then
-                AA = "White"
+                FontColorName = "White"
             Else
-                AA = "Black"
+                FontColorName = "Black"
             End If
 
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGColorFont", AA)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BGColorFont", FontColorName)
         Catch ex As Exception
 
         End Try
@@ -391,131 +383,128 @@ Partial Public Class Form1
     ''' only if this throws.
     ''' </summary>
     Public Shared Function ReadSmallWThumbValue() As Decimal
-        Dim temp1 As Decimal = 72
+        Dim Value As Decimal = 72
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
             ' The string is parsed with the current culture. It matches WriteThumbValues only
             ' while the culture is the same. For example, "72,5" is 72.5 under a comma-decimal
             ' culture.
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallW", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallW", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadSmallHThumbValue() As Decimal
-        Dim temp1 As Decimal = 96
+        Dim Value As Decimal = 96
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallH", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallH", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadMediumWThumbValue() As Decimal
-        Dim temp1 As Decimal = 96
+        Dim Value As Decimal = 96
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumW", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumW", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadMediumHThumbValue() As Decimal
-        Dim temp1 As Decimal = 128
+        Dim Value As Decimal = 128
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumH", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumH", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadBigWThumbValue() As Decimal
-        Dim temp1 As Decimal = 128
+        Dim Value As Decimal = 128
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigW", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigW", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadBigHThumbValue() As Decimal
-        Dim temp1 As Decimal = 171
+        Dim Value As Decimal = 171
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigH", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigH", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadHugeWThumbValue() As Decimal
-        Dim temp1 As Decimal = 171
+        Dim Value As Decimal = 171
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeW", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeW", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Shared Function ReadHugeHThumbValue() As Decimal
-        Dim temp1 As Decimal = 228
+        Dim Value As Decimal = 228
 
-        Dim temp2 As String = ""
+        Dim ErrInfo As String = ""
         Try
-            temp1 = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeH", temp2), Decimal)
+            Value = CType(ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeH", ErrInfo), Decimal)
         Catch ex As Exception
 
         End Try
 
-        Return temp1
+        Return Value
     End Function
 
     Public Sub WriteThumbValues()
-        Dim temp1 As Boolean = True
-
-        Dim temp2 As String = ""
         Try
             ' Written with the current culture's decimal separator, for example 72.5 becomes
             ' "72,5" under a comma-decimal culture. The Read*ThumbValue functions parse it back
             ' the same way.
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallW", sW.ToString(Globalization.CultureInfo.CurrentCulture))
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallH", sH.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallW", sW.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "SmallH", sH.ToString(Globalization.CultureInfo.CurrentCulture))
 
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumW", mW.ToString(Globalization.CultureInfo.CurrentCulture))
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumH", mH.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumW", mW.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "MediumH", mH.ToString(Globalization.CultureInfo.CurrentCulture))
 
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigW", bW.ToString(Globalization.CultureInfo.CurrentCulture))
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigH", bH.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigW", bW.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "BigH", bH.ToString(Globalization.CultureInfo.CurrentCulture))
 
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeW", hW.ToString(Globalization.CultureInfo.CurrentCulture))
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeH", hH.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeW", hW.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "HugeH", hH.ToString(Globalization.CultureInfo.CurrentCulture))
         Catch ex As Exception
 
         End Try
@@ -526,14 +515,14 @@ Partial Public Class Form1
     ''' value keeps it on.
     ''' </summary>
     Public Shared Function ReadSplashValue() As Boolean
-        Dim temp As String = ""
-        Dim fullpath As String
+        Dim Value As String = ""
+        Dim ErrInfo As String
         Dim Result As Boolean = True
 
-        fullpath = ""
+        ErrInfo = ""
         Try
-            temp = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", fullpath)
-            If temp = "NO" Or temp = "False" Then
+            Value = ModRegistry.ReadRegValue(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", ErrInfo)
+            If Value = "NO" Or Value = "False" Then
                 Result = False
             End If
         Catch ex As Exception
@@ -544,13 +533,10 @@ Partial Public Class Form1
     End Function
 
     Public Shared Sub WriteSplashValue(ByVal YesorNo As Boolean)
-        Dim temp1 As Boolean = True
-
-        Dim temp2 As String = ""
         Try
             ' Boolean.ToString gives "True" or "False" whatever the culture, so ReadSplashValue
             ' recognises the "False" written here.
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", YesorNo.ToString(Globalization.CultureInfo.CurrentCulture))
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Splash", YesorNo.ToString(Globalization.CultureInfo.CurrentCulture))
         Catch ex As Exception
 
         End Try
@@ -561,13 +547,11 @@ Partial Public Class Form1
     ''' </summary>
     Public Sub WritePathsValues()
         Try
-            Dim temp1 As Boolean
-
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path1", gPATH1)
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path2", gPATH2)
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path3", gPATH3)
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path4", gPATH4)
-            temp1 = ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path5", gPATH5)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path1", gPATH1)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path2", gPATH2)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path3", gPATH3)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path4", gPATH4)
+            ModRegistry.WriteToRegistry(RegistryHive.CurrentUser, "SOFTWARE\eLIB\", "Path5", gPATH5)
         Catch ex As Exception
 
         End Try
