@@ -8,8 +8,8 @@ Partial Public Class Form1
     Private Sub LoadBooksTHUMB(ByVal CollectionID As Integer, Optional ByVal Query As String = "")
         Me.Cursor = Cursors.WaitCursor
         Dim sSQL As String = ""
-        Dim TMPD As OleDbDataAdapter
-        Dim TMPT As DataTable
+        Dim da As OleDbDataAdapter
+        Dim dt As DataTable
         Dim vSort As String
         ' SORT is the same flag that column clicks toggle, so the title order follows the last
         ' column sort direction.
@@ -27,32 +27,32 @@ Partial Public Class Form1
             sSQL = Query
         End If
 
-        TMPD = New OleDbDataAdapter(sSQL, myConnString)
-        TMPT = New DataTable
+        da = New OleDbDataAdapter(sSQL, myConnString)
+        dt = New DataTable
         ' An invariant locale keeps DataTable comparisons independent of the user's culture.
-        TMPT.Locale = CultureInfo.InvariantCulture
-        TMPD.Fill(TMPT)
-        TMPD.Dispose()
-        TMPD = Nothing
+        dt.Locale = CultureInfo.InvariantCulture
+        da.Fill(dt)
+        da.Dispose()
+        da = Nothing
         ' The upper bound is Count - 1, so zero rows gives an empty array and AddRange adds
         ' nothing.
-        Dim ListArray(TMPT.Rows.Count - 1) As ListViewItem
+        Dim ListArray(dt.Rows.Count - 1) As ListViewItem
         Dim vID As Integer
         Try
 
-            For i = 0 To TMPT.Rows.Count - 1
-                vID = CInt(TMPT.Rows(i)("BookId"))
+            For i = 0 To dt.Rows.Count - 1
+                vID = CInt(dt.Rows(i)("BookId"))
                 ListArray(i) = New ListViewItem
                 With ListArray(i)
                     .Tag = vID
-                    If Not TMPT.Rows(i).IsNull("Title") Then
-                        .Text = TMPT.Rows(i)("Title").ToString
+                    If Not dt.Rows(i).IsNull("Title") Then
+                        .Text = dt.Rows(i)("Title").ToString
                     Else
                         ' A book without a title is shown by its file name.
-                        .Text = Path.GetFileNameWithoutExtension(TMPT.Rows(i)("Filename").ToString)
+                        .Text = Path.GetFileNameWithoutExtension(dt.Rows(i)("Filename").ToString)
                     End If
-                    If Not TMPT.Rows(i).IsNull("CoverArt") Then
-                        GetPicFromBookIDAndPutInImageList(TMPT.Rows(i))
+                    If Not dt.Rows(i).IsNull("CoverArt") Then
+                        GetPicFromBookIDAndPutInImageList(dt.Rows(i))
                         ' This key must match the one GetPicFromBookIDAndPutInImageList adds. For
                         ' example, BookId 42 gives "Val42".
                         .ImageKey = "Val" & vID.ToString
@@ -74,8 +74,8 @@ Partial Public Class Form1
             ListView1.Items.AddRange(ListArray)
             ListView1.EndUpdate()
 
-            TMPT.Dispose()
-            TMPT = Nothing
+            dt.Dispose()
+            dt = Nothing
         End Try
         ' Items.Count covers every item in the list, including any added before this call. Nothing
         ' here clears the list.
@@ -88,12 +88,10 @@ Partial Public Class Form1
             If Me.ListView1.View = View.Details Then
                 If Me.ListView1.BackgroundImage Is Nothing Then
                     Dim item As ListViewItem
-                    Dim blah As Double
                     For Each item In ListView1.Items
                         ' Even indexes (0, 2, 4) are white and odd ones use MenuBar. Sorting
                         ' changes indexes, so this runs again after each column sort.
-                        blah = item.Index Mod 2
-                        If blah = 0 Then
+                        If item.Index Mod 2 = 0 Then
                             item.BackColor = Color.White
                         Else
                             item.BackColor = SystemColors.MenuBar

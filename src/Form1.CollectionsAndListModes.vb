@@ -162,9 +162,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        ' The name must be unique, because the new id is read back by name below; xxcol keeps
+        ' The name must be unique, because the new id is read back by name below; NewCollectionNumber keeps
         ' default names distinct.
-        Dim NewCollectionName As String = "New Collection_" & xxcol.ToString
+        Dim NewCollectionName As String = "New Collection_" & NewCollectionNumber.ToString
         Dim OrderNum As Integer = 0
         Dim PNode As Integer = 0
         ' For root, New Books and Search Results, the collection is stored with order 0 and parent
@@ -176,40 +176,40 @@ Partial Public Class Form1
         End If
         ModDB.DB_AddCollection(NewCollectionName, OrderNum, PNode)
         Dim colid As Integer = ModDB.GetCollectionIDbyName(NewCollectionName)
-        Dim nn As TreeNode = TreeView1.Nodes(0).Nodes.Add(colid.ToString(), NewCollectionName, "FolderCLosed", "Book2")
-        nn.Tag = colid.ToString()
+        Dim NewNode As TreeNode = TreeView1.Nodes(0).Nodes.Add(colid.ToString(), NewCollectionName, "FolderCLosed", "Book2")
+        NewNode.Tag = colid.ToString()
         ' Name holds the id because Nodes.Find searches by Name in RemoveCollection and
         ' SetTreeNodeLabel.
-        nn.Name = colid.ToString()
-        nn.ImageKey = "FolderCLosed"
-        nn.SelectedImageKey = "Book2"
-        nn.Text = NewCollectionName
-        xxcol = xxcol + 1
-        TreeView1.SelectedNode = nn
-        nn.BeginEdit()
+        NewNode.Name = colid.ToString()
+        NewNode.ImageKey = "FolderCLosed"
+        NewNode.SelectedImageKey = "Book2"
+        NewNode.Text = NewCollectionName
+        NewCollectionNumber = NewCollectionNumber + 1
+        TreeView1.SelectedNode = NewNode
+        NewNode.BeginEdit()
     End Sub
 
     Private Sub AddSubCollectionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AddSubCollectionToolStripMenuItem.Click
         Dim PNode As Integer
-        Dim NewCollectionName As String = "New Collection_" & xxcol.ToString
+        Dim NewCollectionName As String = "New Collection_" & NewCollectionNumber.ToString
         Dim OrderNum As Integer = 0
         PNode = 0
-        Dim nn As TreeNode = Nothing
+        Dim NewNode As TreeNode = Nothing
         ' Without a right-clicked node nothing is created.
         If Not (RightNodeClicked Is Nothing) Then
             PNode = RightNodeClicked.Tag
             OrderNum = ModDB.DB_CollectionGetOrder(RightNodeClicked.Tag) + 1
             ModDB.DB_AddCollection(NewCollectionName, OrderNum, PNode)
             Dim colid As Integer = ModDB.GetCollectionIDbyName(NewCollectionName)
-            nn = RightNodeClicked.Nodes.Add(colid.ToString(), NewCollectionName, "FolderCLosed", "Book2")
-            nn.Tag = colid.ToString()
-            nn.Name = colid.ToString()
-            nn.ImageKey = "FolderCLosed"
-            nn.SelectedImageKey = "Book2"
-            nn.Text = NewCollectionName
-            xxcol = xxcol + 1
-            TreeView1.SelectedNode = nn
-            nn.BeginEdit()
+            NewNode = RightNodeClicked.Nodes.Add(colid.ToString(), NewCollectionName, "FolderCLosed", "Book2")
+            NewNode.Tag = colid.ToString()
+            NewNode.Name = colid.ToString()
+            NewNode.ImageKey = "FolderCLosed"
+            NewNode.SelectedImageKey = "Book2"
+            NewNode.Text = NewCollectionName
+            NewCollectionNumber = NewCollectionNumber + 1
+            TreeView1.SelectedNode = NewNode
+            NewNode.BeginEdit()
         End If
     End Sub
 
@@ -562,21 +562,21 @@ SETDETAILMODE:
     Private Sub ResizeListviewColumns()
         Try
             If ListView1.Items.Count > 0 Then
-                Dim cho As ColumnHeader
+                Dim Header As ColumnHeader
                 Dim TW As Integer
-                For Each cho In ListView1.Columns
-                    Select Case cho.Text
+                For Each Header In ListView1.Columns
+                    Select Case Header.Text
                         Case "Read Count"
-                            cho.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+                            Header.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
                         Case "Rating"
                             ' The Rating column matches the width of the image on
                             ' ToolStripMenuItem4.
-                            cho.Width = Me.ToolStripMenuItem4.Image.Width
+                            Header.Width = Me.ToolStripMenuItem4.Image.Width
                         Case Else
-                            cho.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
+                            Header.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
                             ' Content sizing can shrink a column below 14 pixels; the header size
                             ' is then used instead.
-                            If cho.Width < 14 Then cho.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
+                            If Header.Width < 14 Then Header.AutoResize(ColumnHeaderAutoResizeStyle.HeaderSize)
                     End Select
                 Next
                 TW = 0

@@ -454,9 +454,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
-        Dim aboutthing As New AboutBox1
+        Dim AboutForm As New AboutBox1
         Me.Enabled = False
-        aboutthing.Show(Me)
+        AboutForm.Show(Me)
     End Sub
 
     Private Sub PreferencesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PreferencesToolStripMenuItem.Click

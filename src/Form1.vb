@@ -123,7 +123,7 @@ Partial Public Class Form1
     ''' </summary>
     Private ColumnSort As String = ""
     Private CurrentStar As Integer
-    Public xxcol As Integer
+    Public NewCollectionNumber As Integer
     Private isTreeviewExpand As Boolean
     Private RightNodeClicked As System.Windows.Forms.TreeNode
     ''' <summary>

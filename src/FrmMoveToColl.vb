@@ -186,8 +186,8 @@ Public Class FrmMoveToColl
             MsgBox("Please select a collection")
         Else
             ' The counter keeps the name unique, because the new id is read back by name.
-            ' Form1.xxcol is only advanced after the insert.
-            Dim xName As String = "New Collection_" & Form1.xxcol.ToString
+            ' Form1.NewCollectionNumber is only advanced after the insert.
+            Dim xName As String = "New Collection_" & Form1.NewCollectionNumber.ToString
             Dim xOrder As Integer = 0
             Dim xChild As Integer = 0
             ' A subcollection gets the order one past its parent's.
@@ -222,7 +222,7 @@ Public Class FrmMoveToColl
             xxNode2.SelectedImageKey = "Book2"
             xxNode2.Text = xName
 
-            Form1.xxcol = Form1.xxcol + 1
+            Form1.NewCollectionNumber = Form1.NewCollectionNumber + 1
             TreeView1.SelectedNode = xxNode2
             ' Label editing is enabled only for the new node; AfterLabelEdit switches it off
             ' again.
@@ -232,7 +232,7 @@ Public Class FrmMoveToColl
     End Sub
 
     Private Sub ToolStripButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripButton1.Click
-        Dim xName As String = "New Collection_" & Form1.xxcol.ToString
+        Dim xName As String = "New Collection_" & Form1.NewCollectionNumber.ToString
         Dim xOrder As Integer = 0
         Dim xChild As Integer = 0
         ' Order 0 and ChildOf 0 make this a top-level collection, as the loader treats ChildOf 0
@@ -256,7 +256,7 @@ Public Class FrmMoveToColl
         xxNode2.SelectedImageKey = "Book2"
         xxNode2.Text = xName
 
-        Form1.xxcol = Form1.xxcol + 1
+        Form1.NewCollectionNumber = Form1.NewCollectionNumber + 1
         TreeView1.SelectedNode = xxNode2
         TreeView1.LabelEdit = True
         xxNode2.BeginEdit()

@@ -16,7 +16,7 @@ Module ModNet
         Form1.Cursor = Cursors.WaitCursor
         Dim filePath As String = Application.StartupPath & "\version.txt"
         Dim credential As NetworkCredential = Nothing
-        Dim myWebPoxy As WebProxy = Nothing
+        Dim myWebProxy As WebProxy = Nothing
 
         ' try to delete file if not deleted
         Try
@@ -40,7 +40,7 @@ Module ModNet
             ' connection error.
             Try
                 credential = New NetworkCredential(ProxyUser, ProxyPass, ProxyDomain)
-                myWebPoxy = New WebProxy(ProxyAddress, ProxyPort)
+                myWebProxy = New WebProxy(ProxyAddress, ProxyPort)
             Catch ex As Exception
 
             End Try
@@ -48,7 +48,7 @@ Module ModNet
             Try
                 credential = New NetworkCredential
                 ' A proxy without an address sends requests directly.
-                myWebPoxy = New WebProxy
+                myWebProxy = New WebProxy
             Catch ex As Exception
 
             End Try
@@ -57,10 +57,10 @@ Module ModNet
 
         Try
             ' Set credentials by settings
-            myWebPoxy.Credentials = credential
+            myWebProxy.Credentials = credential
             ' Create WebClient class 
             Using Client As New WebClient         ' New instance of webclient 
-                Client.Proxy = myWebPoxy              ' Update some properties of the object : set proxy
+                Client.Proxy = myWebProxy              ' Update some properties of the object : set proxy
                 Client.Credentials = credential       ' Same than proxy but for this instance
                 ' This replaces the client's credentials set above with the user's default
                 ' credentials. The proxy keeps its own credentials.

@@ -127,28 +127,28 @@ Module ModSort
         End Sub
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-            Dim tempte1 As Date
-            Dim tempte2 As Date
+            Dim d1 As Date
+            Dim d2 As Date
 
-            Dim stemp1 As String
-            Dim stemp2 As String
+            Dim s1 As String
+            Dim s2 As String
 
-            stemp2 = CType(y, ListViewItem).SubItems.Item(col).Text
-            stemp1 = CType(x, ListViewItem).SubItems.Item(col).Text
+            s2 = CType(y, ListViewItem).SubItems.Item(col).Text
+            s1 = CType(x, ListViewItem).SubItems.Item(col).Text
 
             ' Empty cells get a fixed 1900 date, so they sort with the oldest entries. Day and
             ' month are both 10, so the string parses the same under day-first and month-first
             ' cultures.
-            If stemp2 = "" Then
-                stemp2 = "10/10/1900 00:00:00"
+            If s2 = "" Then
+                s2 = "10/10/1900 00:00:00"
             End If
-            If stemp1 = "" Then
-                stemp1 = "10/10/1900 00:00:00"
+            If s1 = "" Then
+                s1 = "10/10/1900 00:00:00"
             End If
             ' CDate parses with the current culture, so cell text must match its date format.
-            tempte1 = CDate(stemp1)
-            tempte2 = CDate(stemp2)
-            Compare = Date.Compare(tempte1, tempte2)
+            d1 = CDate(s1)
+            d2 = CDate(s2)
+            Compare = Date.Compare(d1, d2)
         End Function
     End Class
 
@@ -161,25 +161,25 @@ Module ModSort
         End Sub
 
         Public Function Compare(ByVal x As Object, ByVal y As Object) As Integer Implements IComparer.Compare
-            Dim tempte1 As Date
-            Dim tempte2 As Date
+            Dim d1 As Date
+            Dim d2 As Date
 
-            Dim stemp1 As String
-            Dim stemp2 As String
+            Dim s1 As String
+            Dim s2 As String
 
-            stemp2 = CType(y, ListViewItem).SubItems.Item(col).Text
-            stemp1 = CType(x, ListViewItem).SubItems.Item(col).Text
+            s2 = CType(y, ListViewItem).SubItems.Item(col).Text
+            s1 = CType(x, ListViewItem).SubItems.Item(col).Text
 
-            If stemp2 = "" Then
-                stemp2 = "10/10/1900 00:00:00"
+            If s2 = "" Then
+                s2 = "10/10/1900 00:00:00"
             End If
-            If stemp1 = "" Then
-                stemp1 = "10/10/1900 00:00:00"
+            If s1 = "" Then
+                s1 = "10/10/1900 00:00:00"
             End If
-            tempte1 = CDate(stemp1)
-            tempte2 = CDate(stemp2)
+            d1 = CDate(s1)
+            d2 = CDate(s2)
             ' Swapping the operands gives descending date order.
-            Compare = Date.Compare(tempte2, tempte1)
+            Compare = Date.Compare(d2, d1)
         End Function
     End Class
 
