@@ -131,7 +131,7 @@ Partial Public Class Form1
                     Dim NewFNAME As String
                     NewFNAME = ""
                     Try
-                        NewFNAME = InputBox("Please enter new filename (with extension):", "Rename file..", FileName).ToString
+                        NewFNAME = InputBox("Please enter new filename (with extension):", "Rename file..", FileName)
                     Catch ex As Exception
                         NewFNAME = ""
                     End Try
@@ -423,7 +423,7 @@ Partial Public Class Form1
             Dim newISBN As String = ""
             newISBN = ""
             Try
-                newISBN = InputBox("Please enter ISBN :", "ISBN", DefaultResponse).ToString
+                newISBN = InputBox("Please enter ISBN :", "ISBN", DefaultResponse)
             Catch ex As Exception
                 newISBN = ""
             End Try

@@ -280,7 +280,7 @@ Partial Public Class Form1
                 Try
                     ' InputBox returns an empty string on Cancel, so a cancelled prompt skips this
                     ' book and the loop goes on to the next one.
-                    NewTitle = InputBox("Please enter new Title:", "Modify Title..", FnScr).ToString
+                    NewTitle = InputBox("Please enter new Title:", "Modify Title..", FnScr)
                 Catch ex As Exception
                     NewTitle = ""
                 End Try

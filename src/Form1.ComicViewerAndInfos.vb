@@ -192,7 +192,7 @@ Partial Public Class Form1
     Dim cbID As Integer
     Try
       If ListView1.Items.Count > 0 Then
-        Dim MSGBXREP As Microsoft.VisualBasic.MsgBoxResult = MsgBox("Remove entries for files not found on disk ?" & ChrW(13) & ChrW(10) & "WARNING! Ensure your network drives are connected, otherwise you could delete unwanted files !", MsgBoxStyle.YesNoCancel, "Question")
+        Dim MSGBXREP As Microsoft.VisualBasic.MsgBoxResult = MsgBox("Remove entries for files not found on disk ?" & vbCrLf & "WARNING! Ensure your network drives are connected, otherwise you could delete unwanted files !", MsgBoxStyle.YesNoCancel, "Question")
         If MSGBXREP = MsgBoxResult.Yes Then
           DontAskLost = True
         ElseIf MSGBXREP = MsgBoxResult.Cancel Then
@@ -284,7 +284,7 @@ Partial Public Class Form1
       Me.Cursor = Cursors.WaitCursor
       ListView1.BeginUpdate()
       ' On Cancel nothing is written, but EndUpdate and the cursor reset below still run.
-      If MsgBox("WARNING ! This will erase all ISBN, Author, Publisher and Year data from selected books." + ChrW(13) + ChrW(10) + "Do you really want to continue ?", MsgBoxStyle.OkCancel, "Erase all infos") = MsgBoxResult.Ok Then
+      If MsgBox("WARNING ! This will erase all ISBN, Author, Publisher and Year data from selected books." + vbCrLf + "Do you really want to continue ?", MsgBoxStyle.OkCancel, "Erase all infos") = MsgBoxResult.Ok Then
         For Each lvitem As ListViewItem In ListView1.SelectedItems
           ' Each book has its own Try, so a failing write stops the remaining fields of that book
           ' only and the loop goes on.
@@ -339,9 +339,8 @@ Partial Public Class Form1
         My.Application.DoEvents()
         Dim BRow As DataRow = Nothing
         Dim Title, New_Value, Old_Value As String
-        New_Value = ""
         ' One value is asked for once and applied to every selected book.
-        New_Value = InputBox("Please enter Author " & col & " for selected book(s)", "Author " & col & " ...", "").ToString()
+        New_Value = InputBox("Please enter Author " & col & " for selected book(s)", "Author " & col & " ...", "")
         If Not IsInputCancelled(New_Value) Then
           For Each lvitem As ListViewItem In ListView1.SelectedItems
             cbID = CInt(lvitem.Tag)
@@ -387,8 +386,7 @@ Partial Public Class Form1
         My.Application.DoEvents()
         Dim BRow As DataRow = Nothing
         Dim Title, New_Value, Old_Value As String
-        New_Value = ""
-        New_Value = InputBox("Please enter " & col & " for selected book(s).", col & " ...", "").ToString()
+        New_Value = InputBox("Please enter " & col & " for selected book(s).", col & " ...", "")
         If Not IsInputCancelled(New_Value) Then
           For Each lvitem As ListViewItem In ListView1.SelectedItems
             cbID = CInt(lvitem.Tag)
@@ -429,8 +427,7 @@ Partial Public Class Form1
         My.Application.DoEvents()
         Dim BRow As DataRow = Nothing
         Dim Title, New_Value, Old_Value As String
-        New_Value = ""
-        New_Value = InputBox("Please enter " & col & " for selected book(s)", col & " ...", "").ToString()
+        New_Value = InputBox("Please enter " & col & " for selected book(s)", col & " ...", "")
         If Not IsInputCancelled(New_Value) Then
           For Each lvitem As ListViewItem In ListView1.SelectedItems
             cbID = CInt(lvitem.Tag)
@@ -476,10 +473,9 @@ Partial Public Class Form1
           BRow = ModDB.GetBookRowbyID(cbID)
           Old_Value = BRow(col).ToString()
           Title = BRow("Title").ToString()
-          New_Value = ""
           ' Unlike the other fields, ISBN is asked per book with the current value filled in, and
           ' cancelling skips only that book.
-          New_Value = InputBox("Please enter " & col & " for book :" & ChrW(13) & ChrW(10) & Title, col & " ...", Old_Value).ToString()
+          New_Value = InputBox("Please enter " & col & " for book :" & vbCrLf & Title, col & " ...", Old_Value)
           If Not IsInputCancelled(New_Value) Then
             If New_Value <> Old_Value Then
               If Trim(New_Value) = "" Or New_Value = vbNullString Then

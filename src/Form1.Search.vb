@@ -380,7 +380,7 @@ Partial Public Class Form1
         RunSearch()
     End Sub
     Private Sub ToolStripTextBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ToolStripTextBox1.KeyPress
-        If e.KeyChar = Chr(13) Then RunSearch()
+        If e.KeyChar = ControlChars.Cr Then RunSearch()
     End Sub
     Private Sub RunSearch()
         '####################################################################################################

@@ -189,9 +189,8 @@ Partial Public Class Form1
         ' Needs at least two tab pages.
         TabControl1.TabPages(1).Controls.Add(CBZBox)
         With CBZBox
-            ' & joins text, so this is 14: Bottom, Left and Right. The Dock set next takes over
-            ' the layout.
-            .Anchor = 1 & 4 ' This makes header control resize along with form
+            ' The Dock set next takes over the layout.
+            .Anchor = AnchorStyles.Bottom Or AnchorStyles.Left Or AnchorStyles.Right ' This makes header control resize along with form
             .Dock = DockStyle.Fill
             .SizeMode = PictureBoxSizeMode.Zoom
             ' Mono starts loading a new ImageLocation on its own unless told to wait for it, and a
