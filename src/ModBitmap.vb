@@ -5,14 +5,14 @@ Imports ThumbExtract
 Module ModBitmap
 
   ''' <summary>
-  ''' GetThumbnailImage takes the width first, so Height becomes the output width: Resize(img, 150,
-  ''' 200) gives 150 wide by 200 high. A non-numeric or non-positive size returns IMG unchanged.
+  ''' Resize(img, 150, 200) gives 150 wide by 200 high. A non-numeric or non-positive size returns
+  ''' IMG unchanged.
   ''' </summary>
-  Public Function Resize(ByVal IMG As Image, ByVal Height As String, ByVal Width As String) As Image
+  Public Function Resize(ByVal IMG As Image, ByVal Width As String, ByVal Height As String) As Image
     Dim IReturn As Image = IMG
     Try
-      If CDbl(Height) > 0 And CDbl(Width) > 0 Then
-        IReturn = IMG.GetThumbnailImage(CInt(Height), CInt(Width), Nothing, IntPtr.Zero)
+      If CDbl(Width) > 0 And CDbl(Height) > 0 Then
+        IReturn = IMG.GetThumbnailImage(CInt(Width), CInt(Height), Nothing, IntPtr.Zero)
       End If
     Catch ex As Exception
     End Try
@@ -148,18 +148,16 @@ Module ModBitmap
 
     Try
       'Custom work for monochrome images, to be sure to make them fit (remove transparency)...
-      Dim OptimizedImage As Bitmap = Img
-      ' OptimizedImage is Img itself, not a copy.
-      OptimizedImage.MakeTransparent(Color.FromArgb(13, 11, 12))
+      Img.MakeTransparent(Color.FromArgb(13, 11, 12))
 
       'Declaration of variables for drawing graphics
       Using IMG2 As Graphics = Graphics.FromImage(OptimizedCover)
         'Everything happens behind IMG2... (taken from the variable using IMG2 as Graphics = ...)
         'Center the image inside the cover
-        With OptimizedImage
+        With Img
           ' The image is drawn unscaled and centred. A 48 x 48 icon on 96 x 128 lands at (24, 40),
           ' and a 300 x 400 image on 150 x 200 starts at (-75, -100), so it is cropped evenly.
-          IMG2.DrawImage(OptimizedImage, (OptimizedCover.Width - Img.Width) / 2.0F, (OptimizedCover.Height - Img.Height) / 2.0F, OptimizedImage.Width, OptimizedImage.Height)
+          IMG2.DrawImage(Img, (OptimizedCover.Width - Img.Width) / 2.0F, (OptimizedCover.Height - Img.Height) / 2.0F, Img.Width, Img.Height)
         End With
 
       End Using

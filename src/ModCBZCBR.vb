@@ -19,7 +19,7 @@ Module ModCBZCBR
   ''' The .cbr branch of ExtractFileFromCBArchive unpacks through this decompressor, so
   ''' GetFilenamesCBArchive must list the same archive first.
   ''' </summary>
-  Private d As RARNET.Decompressor
+  Private CbrDecompressor As RARNET.Decompressor
 
 
   Public Function GetCBThumb(ByVal archiveFilename As String, ByVal IDBook As Integer) As Image
@@ -74,10 +74,10 @@ Module ModCBZCBR
     Select Case System.IO.Path.GetExtension(archiveFilename).ToLower(System.Globalization.CultureInfo.CurrentCulture)
       Case ".cbr"
         ' Lister le contenu de cbr....
-        d = New Decompressor(archiveFilename)
+        CbrDecompressor = New Decompressor(archiveFilename)
         i = 0
         Dim fn As RARNET.Decompressor.RAREntry
-        For Each fn In d.RARFiles
+        For Each fn In CbrDecompressor.RARFiles
           Filename = fn
           FExtension = System.IO.Path.GetExtension(Filename.FileName).ToLower(System.Globalization.CultureInfo.CurrentCulture)
 
@@ -86,7 +86,7 @@ Module ModCBZCBR
             Array.Resize(Items, i + 1)
             ' CBR names are kept as the entry reports them, while CBZ names below are cut to the
             ' bare file name.
-            Items(i) = CStr(Filename.FileName)
+            Items(i) = Filename.FileName
             i = i + 1
           End If
         Next
@@ -103,7 +103,6 @@ Module ModCBZCBR
         ' Lister le contenu de cbz....
         IFiles = 0
 
-        Dim fsInput As FileStream = Nothing
         Dim zipStream As ZipInputStream = New ZipInputStream(New FileStream(archiveFilename, FileMode.Open, FileAccess.Read))
 
         Filename2 = zipStream.GetNextEntry()
@@ -126,9 +125,6 @@ Module ModCBZCBR
 
         If Not zipStream Is Nothing Then
           zipStream.Close()
-        End If
-        If Not fsInput Is Nothing Then
-          fsInput.Close()
         End If
 
         ' Trier le tableau (with no images Items is Nothing, as in the CBR branch)
@@ -163,7 +159,7 @@ Module ModCBZCBR
 
         ' Files already extracted are reused and never extracted again.
         If System.IO.File.Exists(UsrTmpDir & "\" & IDBook & "\" & Filename) = False Then
-          d.UnPack(Filename, UsrTmpDir & "\" & CStr(IDBook) & "\")
+          CbrDecompressor.UnPack(Filename, UsrTmpDir & "\" & CStr(IDBook) & "\")
         End If
 
         BtpDir = UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename
