@@ -71,13 +71,8 @@ Module ModBitmap
   ''' The stream is not disposed, because GDI+ needs it for as long as the image is in use.
   ''' </summary>
   Public Function LoadImageFromBytes(ByVal StreamBytes() As Byte) As Image
-    Dim BM As Image
-
     'Converts a stream of bytes into an object
-    BM = Image.FromStream(New MemoryStream(StreamBytes))
-
-    'Returns bitmap as an image
-    Return (BM)
+    Return Image.FromStream(New MemoryStream(StreamBytes))
   End Function
 
   Public Function GetBytesFromImageInClipboard() As Byte()

@@ -146,7 +146,6 @@ Module ModCBZCBR
     Dim len As Integer
     Dim zipStream2 As FileStream
     Dim BookExtractedFile As String = ""
-    Dim BtpDir As String
     Dim ZipEntry2 As ZipEntry
 
     Select Case System.IO.Path.GetExtension(archiveFilename).ToLower(System.Globalization.CultureInfo.CurrentCulture)
@@ -162,8 +161,7 @@ Module ModCBZCBR
           CbrDecompressor.UnPack(Filename, UsrTmpDir & "\" & CStr(IDBook) & "\")
         End If
 
-        BtpDir = UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename
-        Return BtpDir
+        Return UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename
       Case ".cbz"
 
         If System.IO.File.Exists((UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename)) = False Then
@@ -227,8 +225,7 @@ Module ModCBZCBR
             zipStream2.Close()
           End If
         Else
-          BtpDir = UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename
-          Return BtpDir
+          Return UsrTmpDir & "\" & CStr(IDBook) & "\" & Filename
 
         End If
 

@@ -596,8 +596,7 @@ Module ModDB
     Public Function GetFileSize(ByVal MyFilePath As String) As Integer
         Try
             Dim MyFileInfo As New IO.FileInfo(MyFilePath)
-            Dim FileSize As Integer = CInt(MyFileInfo.Length / 1000)
-            Return FileSize
+            Return CInt(MyFileInfo.Length / 1000)
         Catch ex As Exception
 
         End Try
@@ -619,7 +618,6 @@ Module ModDB
         Dim mFilename As System.IO.FileInfo
         Dim beforeStat As Long
         Dim afterStat As Long
-        Dim sstat As Long
         mFilename = New FileInfo(DBFile)
 
         beforeStat = mFilename.Length
@@ -650,8 +648,7 @@ Module ModDB
         afterStat = mFilename.Length
         ' Percentage saved, rounded. Example: 2,000,000 bytes before and 1,500,000 after gives 100
         ' - (0.00005 * 1,500,000) = 25.
-        sstat = CLng(100 - ((100 / beforeStat) * afterStat))
-        Return sstat
+        Return CLng(100 - ((100 / beforeStat) * afterStat))
     End Function
 #End Region
 

@@ -199,12 +199,10 @@ Module ModSort
 
             Dim s2 As Integer
             Dim s1 As Integer
-            Dim returnval As Integer
 
             s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text)
             s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text)
-            returnval = s1 - s2
-            Return returnval
+            Return s1 - s2
         End Function
     End Class
 
@@ -220,13 +218,11 @@ Module ModSort
 
             Dim s2 As Integer
             Dim s1 As Integer
-            Dim returnval As Integer
 
             s1 = ModSort.GetKBFromFormattedSize(CType(x, ListViewItem).SubItems.Item(col).Text)
             s2 = ModSort.GetKBFromFormattedSize(CType(y, ListViewItem).SubItems.Item(col).Text)
             ' Swapping the operands gives descending size order.
-            returnval = s2 - s1
-            Return returnval
+            Return s2 - s1
         End Function
 
     End Class
