@@ -162,8 +162,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
-        ' The name must be unique, because the new id is read back by name below; NewCollectionNumber keeps
-        ' default names distinct.
+        ' The name must be unique, because the new id is read back by name below;
+        ' NewCollectionNumber keeps default names distinct.
         Dim NewCollectionName As String = "New Collection_" & NewCollectionNumber.ToString
         Dim OrderNum As Integer = 0
         Dim PNode As Integer = 0
